@@ -161,7 +161,7 @@ Public Class DetectChanges
         If ChangedFile = _srfile Then 'it has the same file name
             LogAppEvent("Change to SR file detected", False)
             If SRRunning Then
-                TDialog.Show(rescol.GetString("SRRunning"), rescol.GetString("Info"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+                TDialog.Show(rescol.GetString("SRRunning"), rescol.GetString("Information"), MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
             ' This blocks the task's thread, checking once a second, so the table is never rebuilt
             ' while a replace job is running.

@@ -21,7 +21,7 @@ Module ExecuteRuleSet
         Else
             Dim info As String = RM.GetString("tabdesc") & vbNewLine & btn.Label & " " & RM.GetString("tabproc")
 
-            Dim mbr As DialogResult = TDialog.Show(info, RM.GetString("Info"), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            Dim mbr As DialogResult = TDialog.Show(info, RM.GetString("Information"), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
             If mbr = DialogResult.Yes Then
                 Dim previousbool As Microsoft.Office.Interop.Word.WdViewType

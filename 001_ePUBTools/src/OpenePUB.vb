@@ -80,7 +80,7 @@ Partial Module OpenePUB
             notes = adjust_notes()
             If notes > 0 Then
                 TDialog.Show(res_man.GetString("ContainsNotes1") & vbCrLf & res_man.GetString("ContainsNotes2"), _
-                             res_man.GetString("Warning"), _
+                             res_man.GetString("warning"), _
                              MessageBoxButtons.OK, _
                              MessageBoxIcon.Warning)
             End If
@@ -157,6 +157,7 @@ Partial Module OpenePUB
                 FileList.Add(target)
             End If
         Next
+        zipstore.Close()
 
         Helper.LogAppEvent("Extracting ePUB finished.", True)
         Return FileList
@@ -336,7 +337,7 @@ Partial Module OpenePUB
         Next
         If raise_error > 0 Then
             TDialog.Show(res_man.GetString("ContainsSVG1") & vbCrLf & res_man.GetString("ContainsSVG2"), _
-                             res_man.GetString("Warning"), _
+                             res_man.GetString("warning"), _
                              MessageBoxButtons.OK, _
                              MessageBoxIcon.Warning)
         End If

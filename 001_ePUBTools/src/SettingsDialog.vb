@@ -688,7 +688,7 @@ Public Class SettingsDialog
 
         Globals.Ribbons.Ribbon1.btnMathML.Label = rm.GetString("btnMathML")
         Globals.Ribbons.Ribbon1.btnVerCheck.Label = rm.GetString("btnUpdate")
-        Globals.Ribbons.Ribbon1.grpImExport.Label = rm.GetString("grpProcess")
+        Globals.Ribbons.Ribbon1.grpImExport.Label = rm.GetString("grpImExport")
         Globals.Ribbons.Ribbon1.grpInserts.Label = rm.GetString("grpInserts")
         Globals.Ribbons.Ribbon1.grpCheckers.Label = rm.GetString("grpCheckers")
         Globals.Ribbons.Ribbon1.grpTools.Label = rm.GetString("grpTools")

@@ -11,7 +11,7 @@ Public Class ThisAddIn
         Helper.LogAppEvent("Starting add-in", False)
         ' Any value other than "default" must be a valid culture name, or the CultureInfo
         ' constructor throws.
-        If Not ConfigOpt.GetString("UILang") = "default" Then
+        If Not ConfigOpt.GetString("UILang") = "default" And Not ConfigOpt.GetString("UILang") = "" Then
             Thread.CurrentThread.CurrentUICulture = New System.Globalization.CultureInfo(ConfigOpt.GetString("UILang"))
         Else
             Thread.CurrentThread.CurrentUICulture = CultureInfo.GetCultureInfo(Application.LanguageSettings.LanguageID(MsoAppLanguageID.msoLanguageIDUI))

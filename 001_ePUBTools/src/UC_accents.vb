@@ -31,4 +31,8 @@ Public Class UC_accents
         End If
     End Sub
 
+    Private Sub BtnAccent_Click(ByVal sender As Object, ByVal e As EventArgs)
+        forms.showEL1(Helper.AccentFile)
+    End Sub
+
 End Class

@@ -48,12 +48,12 @@ Public Class UC_mark
             ' ValidateMark returns the exact text "Valid" on success; any other text is the
             ' reason, shown under the error heading.
             If Not valid = "Valid" Then
-                Dordara.TDialog.TDialog.Show(RM.GetString("NoValidate") + vbCrLf + valid, RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Global.Dordara.TDialog.TDialog.Show(RM.GetString("NoValidate") + vbCrLf + valid, RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
             forms.callME1(Filename)
         Else
-            Dordara.TDialog.TDialog.Show(RM.GetString("replacedocnotexist"), RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Global.Dordara.TDialog.TDialog.Show(RM.GetString("replacedocnotexist"), RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
 
     End Sub
@@ -83,7 +83,7 @@ Public Class UC_mark
         If result = Windows.Forms.DialogResult.OK Then
             Dim valid As String = Validate_XML.ValidateMark(odlg.FileName)
             If Not valid = "Valid" Then
-                Dordara.TDialog.TDialog.Show(RM.GetString("NoValidate") + vbCrLf + valid, RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Global.Dordara.TDialog.TDialog.Show(RM.GetString("NoValidate") + vbCrLf + valid, RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Exit Sub
             End If
 

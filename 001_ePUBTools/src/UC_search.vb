@@ -2,6 +2,7 @@ Imports System.IO
 Imports System.Resources
 Imports Dordara.TDialog
 Imports Dordara.TorviZo
+Imports ePUBTools.SettingsDialog
 
 Public Class UC_search
     Dim Preload As Boolean = False

@@ -24,7 +24,7 @@ Public Class UC_symbol
         Me.btnDefaults.Text = RM.GetString("btnDefaultSymbols")
         ' Preload is still False here, so this assignment does not write the text back through
         ' TextChanged.
-        Me.tbSymbolList.Text = SettingsDialog.SymbolString()
+        Me.tbSymbolList.Text = SettingsDialog.SymbolString
         Preload = True
 
     End Sub

@@ -67,7 +67,7 @@ Module Validate_XML
     Public Function CheckTempMarkFile(filename As String) As Boolean
         Dim resUmgr As New ResourceManager("ePUBTools.stringcol", GetType(frmCE1).Assembly)
         CheckTempMarkFile = True
-        If filename = xmlSRFile Then
+        If filename = xmlMarkFile Then
             TDialog.TDialog.Show(resUmgr.GetString("Tempnotallowed"), resUmgr.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             CheckTempMarkFile = False
         End If

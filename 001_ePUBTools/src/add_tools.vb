@@ -295,8 +295,8 @@ uitstap2:
         ' CSCDoorstarten. An answer is therefore picked up up to a second late.
         While CSCDoorstarten = False
             Dim vDT_Stop As Object
-            vDT_Stop = Timer 'remember the time that this started
-            While Timer < vDT_Stop + 1
+            vDT_Stop = DateAndTime.Timer 'remember the time that this started
+            While DateAndTime.Timer < vDT_Stop + 1
                 Application.DoEvents()
             End While
         End While
@@ -330,8 +330,8 @@ uitstap2:
         forms.callCSS(label, Stap)
         While CSSDoorstarten = False
             Dim vDT_Stop As Object
-            vDT_Stop = Timer 'remember the time that this started
-            While Timer < vDT_Stop + 1
+            vDT_Stop = DateAndTime.Timer 'remember the time that this started
+            While DateAndTime.Timer < vDT_Stop + 1
                 Application.DoEvents()
             End While
         End While

@@ -187,6 +187,42 @@ Module analysis
         results(UBound(results)) = "Number of soft hyphens in this Document: " & CStr(nohyph)
     End Sub
 
+    Private Sub Count_Brokenparagraphs()
+        Dim brokenCnt As Integer = 0
+        With wordapp.Selection.Find
+            .ClearFormatting()
+            ' A paragraph that ends in a lower case letter, comma, colon or semicolon and is followed
+            ' by one that starts in lower case is taken as one paragraph broken in two.
+            .Text = "[,:;a-z]^13[a-z]"
+            .Forward = True
+            .Wrap = WdFindWrap.wdFindContinue
+            .MatchWildcards = True
+            .Execute()
+            Do While .Found = True
+                brokenCnt = brokenCnt + 1
+                .Execute()
+            Loop
+        End With
+        ReDim Preserve results(UBound(results) + 1)
+        results(UBound(results)) = "Number of broken paragraphs: " & CStr(brokenCnt)
+    End Sub
+
+    Private Sub Analyse_Styles()
+        Dim sc As New List(Of String)
+        Dim stylenames As String = ""
+        Dim Par As Paragraph
+        ' The paragraph styles in use, each once, in the order of their first paragraph.
+        For Each Par In worddoc.Paragraphs
+            If Not sc.Contains(Par.Style.namelocal) Then sc.Add(Par.Style.namelocal)
+        Next
+        For Each s As String In sc
+            stylenames = stylenames & s & "/"
+        Next
+        ReDim Preserve results(UBound(results) + 2)
+        results(UBound(results) - 1) = "Number of styles in this Document: " & CStr(sc.Count)
+        results(UBound(results)) = "Styles in this Document: " & stylenames
+    End Sub
+
     Private Sub Analyse_Fonts()
         Dim oDOCX As New System.Xml.XmlDocument()
         Dim fonts As String = ""
@@ -376,6 +412,21 @@ Module analysis
         ReDim Preserve results(UBound(results) + 2)
         results(UBound(results) - 1) = "Number of tab characters: " & CStr(tabCnt(1))
         results(UBound(results)) = "Number of multiple tab characters: " & CStr(tabCnt(2))
+    End Sub
+
+    Private Sub Identify_Chapters()
+        Dim chapCnt(2) As Integer
+        Dim Par As Paragraph
+        Dim heading1 As String = worddoc.Styles(WdBuiltinStyle.wdStyleHeading1).NameLocal
+        ' Slot 1 counts the paragraphs in Heading 1, slot 2 the paragraphs that start with the word
+        ' Chapter (as after OCR, where headings have no style).
+        For Each Par In worddoc.Paragraphs
+            If Par.Style.namelocal = heading1 Then chapCnt(1) = chapCnt(1) + 1
+            If LCase(Par.Range.Text) Like "chapter*" Then chapCnt(2) = chapCnt(2) + 1
+        Next
+        ReDim Preserve results(UBound(results) + 2)
+        results(UBound(results) - 1) = "Estimated number of chapters (paragraphs in " & heading1 & "): " & CStr(chapCnt(1))
+        results(UBound(results)) = "Estimated number of chapters (paragraphs starting with Chapter): " & CStr(chapCnt(2))
     End Sub
 
     Private Sub Count_Alignment()

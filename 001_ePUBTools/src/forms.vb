@@ -439,7 +439,7 @@ Module forms
     Public Sub showACD()
         Dim RM As New Resources.ResourceManager("ePUBTools.stringcol", GetType(ePUBTools.frmACD).Assembly)
         myfrmACD = New frmACD
-        myfrmACD.Text = RM.GetString("CreateCustomDic")
+        myfrmACD.Text = RM.GetString("btnCreateCustomDic")
         myfrmACD.ShowDialog()
     End Sub
 

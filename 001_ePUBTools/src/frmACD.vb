@@ -54,12 +54,12 @@ Public Class frmACD
         tbCustomDicName.Text = tbCustomDicName.Text.Replace(" ", "_")
         dicname = tbCustomDicName.Text & ".dic"
         If File.Exists(UserDicDirH & dicname) Then
-            Dordara.TDialog.TDialog.Show(resxMan.GetString("DicOtherName"), resxMan.GetString("Information"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Global.Dordara.TDialog.TDialog.Show(resxMan.GetString("DicOtherName"), resxMan.GetString("Information"), MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             ' The new file holds only the two-byte UTF-16 byte order mark.
             Dim sw As New StreamWriter(UserDicDirH & dicname, False, Encoding.Unicode)
             sw.Close()
-            Dordara.TDialog.TDialog.Show(resxMan.GetString("CustomDicCreated"), resxMan.GetString("Information"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Global.Dordara.TDialog.TDialog.Show(resxMan.GetString("CustomDicCreated"), resxMan.GetString("Information"), MessageBoxButtons.OK, MessageBoxIcon.Information)
             forms.closeACD()
         End If
     End Sub

@@ -928,9 +928,9 @@ Public Class frmCS1
         End If
         Dim x As Integer = CInt(dutchWord)
         Dim y As String = x.ToString("x4")
-        ' For example LCID 1043 with the code "nl" gives ExcludeDictionaryNL1043.lex in Word's
+        ' For example LCID 1043 with the code "nl" gives ExcludeDictionaryNL0413.lex in Word's
         ' custom dictionary folder.
-        ExcludeFile = UserDicDirW & "ExcludeDictionary" & Global.Dordara.TorviZo.Language.TwoLetterISOLCID(dutchWord).ToUpper & x & ".lex"
+        ExcludeFile = UserDicDirW & "ExcludeDictionary" & Global.Dordara.TorviZo.Language.TwoLetterISOLCID(dutchWord).ToUpper & y & ".lex"
         ExcludeWords.Clear()
         If System.IO.File.Exists(ExcludeFile) Then
             Dim Rooster As New StreamReader(ExcludeFile)

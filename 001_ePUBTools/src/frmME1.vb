@@ -5,7 +5,6 @@ Imports System.Runtime.InteropServices
 Imports System.IO
 Imports Dordara.TorviZo.OperationsIO
 Imports Dordara.TorviZo.Logging
-Imports Dordara.TDialog
 Imports Dordara.TorviZo.ConfigFile
 Public Class frmME1
     Dim RM As New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmME1).Assembly)
@@ -65,7 +64,7 @@ Public Class frmME1
                     counter = counter + 1
                 Else
                     LogAppEvent("Saving mark file failed. File is locked, even after 1 second. Please try again later or release lock.")
-                    TDialog.TDialog.Show(RM.GetString("MarkSaveFailed") & "file is locked. Try again later or release lock.", RM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    TDialog.TDialog.Show(RM.GetString("MarkSaveFailed") & "file is locked. Try again later or release lock.", RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If
             Loop
@@ -75,11 +74,11 @@ Public Class frmME1
             TempMarkRules.WriteXml(_filename)
             TempMarkRules.WriteXml(xmlMarkFile)
             'update CRC32-hash in config-file
-            ConfigOpt.SetString("CRC32hash", Encryption.CRC32_hash(_filename))
+            ConfigOpt.SetString("CRC32hashMark", Encryption.CRC32_hash(_filename))
             LogAppEvent("Created XML Mark Rule file successfully")
         Catch ex As Exception
             LogAppEvent("Error writing MarkFile. Error: " & ex.Message)
-            TDialog.TDialog.Show(RM.GetString("MarkSaveFailed") & ex.Message, RM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            TDialog.TDialog.Show(RM.GetString("MarkSaveFailed") & ex.Message, RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Cursor = Cursors.Default
             Exit Sub
         End Try
@@ -201,7 +200,7 @@ Public Class frmME1
                 File.Copy(_filename, xmlMarkFile, True)
             Catch ex As Exception
                 Logging.LogAppEvent("Error copying mark file. Message: " & ex.Message)
-                TDialog.TDialog.Show(RM.GetString("CopyError") & ex.Message, RM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                TDialog.TDialog.Show(RM.GetString("CopyError") & ex.Message, RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Me.Dispose()
             End Try
         End If

@@ -99,6 +99,15 @@ GetType(frmUS1).Assembly)
 
     End Sub
 
+    ''' <summary>
+    ''' Lists the custom styles in use in the document.
+    ''' </summary>
+    Public Sub fill()
+        For Each stijl As Microsoft.Office.Interop.Word.Style In Helper.worddoc.Styles
+            If stijl.InUse And Not stijl.BuiltIn Then clbStyles.Items.Add(stijl.NameLocal)
+        Next
+    End Sub
+
     'Select All styles
     Private Sub btnSelectAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSelectAll.Click
 

@@ -56,11 +56,11 @@ Public Class frmVE1
         VM4BronDoc.Close(Word.WdSaveOptions.wdSaveChanges)
         wordapp.Quit(False)
         If Not VM4BronDoc Is Nothing Then
-            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(VM4BronDoc)
+            If System.Runtime.InteropServices.Marshal.IsComObject(VM4BronDoc) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(VM4BronDoc)
             VM4BronDoc = Nothing
         End If
         If Not wordapp Is Nothing Then
-            System.Runtime.InteropServices.Marshal.FinalReleaseComObject(wordapp)
+            If System.Runtime.InteropServices.Marshal.IsComObject(wordapp) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(wordapp)
             wordapp = Nothing
         End If
         DocOpen = False
@@ -112,7 +112,7 @@ Public Class frmVE1
                         i = i + 1
                     Else
                         LogAppEvent("Saving XML SR file failed. File is locked, even after 1 second. Please try again later or release lock.", True)
-                        TDialog.Show(RM.GetString("SRSaveFailed") & "file is locked. Try again later or release lock.", RM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                        TDialog.Show(RM.GetString("SRSaveFailed") & "file is locked. Try again later or release lock.", RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Hand)
                         Cursor = Cursors.Default
                         Exit Sub
                     End If
@@ -134,7 +134,7 @@ Public Class frmVE1
                     i = i + 1
                 Else
                     LogAppEvent("Saving working SR file failed. File is locked, even after 1 second. Please try again later or release lock.", True)
-                    TDialog.Show(RM.GetString("SRSaveFailed") & "file is locked. Try again later or release lock.", RM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                    TDialog.Show(RM.GetString("SRSaveFailed") & "file is locked. Try again later or release lock.", RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Hand)
                     Cursor = Cursors.Default
                     Exit Sub
                 End If
@@ -147,7 +147,7 @@ Public Class frmVE1
             LogAppEvent("Created XML SR Rule file", True)
         Catch ex As Exception
             LogAppEvent("Error writing SR File. Error: " & ex.Message, True)
-            TDialog.Show(RM.GetString("SRSaveFailed") & ex.Message, RM.GetString("Error"), MessageBoxButtons.OK, MessageBoxIcon.Hand)
+            TDialog.Show(RM.GetString("SRSaveFailed") & ex.Message, RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Hand)
             Cursor = Cursors.Default
             Exit Sub
         End Try
@@ -244,6 +244,17 @@ Public Class frmVE1
             wordtable.Cell(i + 1, 2).Range.Text = Sumtable(i, 1)
 
         Next
+    End Sub
+
+    Public Sub create_table(ByVal Tabnr As Integer, ByVal Description As String)
+        ' A new rule set gets its own table at the end of the document, after a paragraph with its
+        ' description, so it becomes table Tabnr.
+        Dim rng As Word.Range = VM4BronDoc.Content
+        rng.InsertParagraphAfter()
+        rng.InsertAfter(Description)
+        rng.InsertParagraphAfter()
+        rng.Collapse(Word.WdCollapseDirection.wdCollapseEnd)
+        VM4BronDoc.Tables.Add(rng, 1, 7)
     End Sub
 
     Public Sub save_table()
@@ -444,7 +455,7 @@ Public Class frmVE1
     End Sub
     Private Sub btnDelRuleSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelRuleSet.Click
         Dim RM As New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmVE1).Assembly)
-        Dim ergens As DialogResult = TDialog.Show(RM.GetString("gridchanged"), RM.GetString("Warning"), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
+        Dim ergens As DialogResult = TDialog.Show(RM.GetString("gridchanged"), RM.GetString("warning"), MessageBoxButtons.YesNo, MessageBoxIcon.Exclamation)
         If ergens = DialogResult.No Then Exit Sub
         Dim teverwijderenindex As Integer = lbRulesets.SelectedIndex
         Dim teverwijderentabel As Integer = Sumtable(teverwijderenindex, 0)

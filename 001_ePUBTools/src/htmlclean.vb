@@ -107,7 +107,7 @@ Partial Module htmlclean
         LogAppEvent("Check if file has been saved under this name before.", True)
         ' Checked after the saves above, so this tests the name Word is now working on.
         If IO.File.Exists(Helper.worddoc.FullName) = False Then
-            Global.Dordara.TDialog.TDialog.Show("File has not been saved yet.", resourcemanager2.GetString("errorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Global.Dordara.TDialog.TDialog.Show("File has not been saved yet.", resourcemanager2.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         Else
             epubname = Left(Helper.worddoc.FullName, InStrRev(Helper.worddoc.FullName, ".") - 1) & ".epub"
@@ -278,7 +278,7 @@ Partial Module htmlclean
     Public Sub replace_notes()
         Dim fnote As String = ""
 
-        If worddoc.Endnotes.Count <= 0 Then
+        If worddoc.Endnotes.Count <= 0 And worddoc.Footnotes.Count <= 0 Then
             ' do nothing
         Else
 

@@ -162,4 +162,79 @@ Module styles
         Dim empoint As Decimal = CDec(pt / 16)
         pt2em = Decimal.Round(empoint, 1)
     End Function
+
+    ''' <summary>
+    ''' Read the Normal style into the normal_ variables and start the stylesheet with its rule.
+    ''' </summary>
+    Public Sub gather_normal()
+        Dim stijl As Word.Style = worddoc.Styles(Word.WdBuiltinStyle.wdStyleNormal)
+        normal_marginlft = getmargin(stijl, 1)
+        normal_marginrght = getmargin(stijl, 2)
+        normal_margintop = getmargin(stijl, 3)
+        normal_marginbot = getmargin(stijl, 4)
+        normal_indent = getmargin(stijl, 5)
+        normal_fontsize = stijl.Font.Size
+        normal_alignment = get_alignment(stijl.ParagraphFormat.Alignment)
+
+        normal = "p {" & vbCr
+        normal &= "margin-left: " & em(normal_marginlft) & ";" & vbCr
+        normal &= "margin-right: " & em(normal_marginrght) & ";" & vbCr
+        normal &= "margin-top: " & em(normal_margintop) & ";" & vbCr
+        normal &= "margin-bottom: " & em(normal_marginbot) & ";" & vbCr
+        normal &= "text-indent: " & em(normal_indent) & ";" & vbCr
+        normal &= "text-align: " & normal_alignment & ";" & vbCr
+        normal &= "font-family: """ & stijl.Font.Name & """;}" & vbCr & vbCr
+        stylesheet = normal
+    End Sub
+
+    ''' <summary>
+    ''' One rule per kept style (also for Word's CxSpFirst/Middle/Last classes), holding only what differs
+    ''' from Normal. The class name is the style name cleaned as in frmUS1.
+    ''' </summary>
+    Public Sub get_styles()
+        Dim stijl As Word.Style, klasse As String, rule As String
+        For Each stylename As String In DistinctStyles.Distinct()
+            stijl = worddoc.Styles(stylename)
+            klasse = Replace(Replace(Replace(Replace(stylename, "_", ""), " ", ""), "(", ""), ")", "")
+            rule = ""
+            If getmargin(stijl, 1) <> normal_marginlft Then rule &= "margin-left: " & em(getmargin(stijl, 1)) & ";" & vbCr
+            If getmargin(stijl, 2) <> normal_marginrght Then rule &= "margin-right: " & em(getmargin(stijl, 2)) & ";" & vbCr
+            If getmargin(stijl, 3) <> normal_margintop Then rule &= "margin-top: " & em(getmargin(stijl, 3)) & ";" & vbCr
+            If getmargin(stijl, 4) <> normal_marginbot Then rule &= "margin-bottom: " & em(getmargin(stijl, 4)) & ";" & vbCr
+            If getmargin(stijl, 5) <> normal_indent Then rule &= "text-indent: " & em(getmargin(stijl, 5)) & ";" & vbCr
+            If get_alignment(stijl.ParagraphFormat.Alignment) <> normal_alignment Then rule &= "text-align: " & get_alignment(stijl.ParagraphFormat.Alignment) & ";" & vbCr
+            If stijl.Font.Size <> normal_fontsize Then rule &= "font-size: " & fontsize(stijl.Font.Size) & ";" & vbCr
+            If ConfigOpt.GetBool("FontInStyles") Then
+                rule &= "font-family: """ & stijl.Font.Name & """;" & vbCr
+                htmlclean.Fontlist(stijl.NameLocal) = stijl.Font.Name
+            End If
+            stylesheet &= "p." & klasse & ", p." & klasse & "CxSpFirst, p." & klasse & "CxSpMiddle, p." & klasse & "CxSpLast {" & vbCr & rule & "}" & vbCr & vbCr
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Font and size of the headings h1 to h6 from Word's Heading 1 to Heading 6 styles.
+    ''' </summary>
+    Public Sub GetStandardStyles()
+        Dim stijl As Word.Style
+        For i = 1 To 6
+            ' wdStyleHeading1 is -2, wdStyleHeading6 is -7.
+            stijl = worddoc.Styles(Word.WdBuiltinStyle.wdStyleHeading1 - (i - 1))
+            htmlclean.Fontlist(stijl.NameLocal) = stijl.Font.Name
+            stylesheet &= "h" & i & " {" & vbCr
+            stylesheet &= "font-family: """ & stijl.Font.Name & """;" & vbCr
+            stylesheet &= "font-size: " & fontsize(stijl.Font.Size) & ";}" & vbCr & vbCr
+        Next
+    End Sub
+
+    Private Function em(pt As Integer) As String
+        Return pt2em(pt).ToString(CultureInfo.InvariantCulture) & "em"
+    End Function
+
+    ''' <summary>
+    ''' A font size relative to the size of Normal, e.g. 18 pt against 12 pt gives 1.5em.
+    ''' </summary>
+    Private Function fontsize(size As Decimal) As String
+        Return Decimal.Round(size / normal_fontsize, 2).ToString(CultureInfo.InvariantCulture) & "em"
+    End Function
 End Module

@@ -177,31 +177,31 @@ Module voorbewerken
             Case "sc"
                 wordapp.Selection.Find.Font.smallcaps = True
                 wordapp.Selection.Find.Replacement.Font.smallcaps = False
-                tgStart = "fmtmarksmallcaps"
+                tgStart = "dordarasmallcaps"
             Case "i"
                 wordapp.Selection.Find.Font.Italic = True
                 wordapp.Selection.Find.Replacement.Font.Italic = False
-                tgStart = "fmtmarkitalic"
+                tgStart = "dordaraitalic"
             Case "b"
                 wordapp.Selection.Find.Font.Bold = True
                 wordapp.Selection.Find.Replacement.Font.Bold = False
-                tgStart = "fmtmarkbold"
+                tgStart = "dordarabold"
             Case "u"
                 wordapp.Selection.Find.Font.Underline = True
                 wordapp.Selection.Find.Replacement.Font.Underline = False
-                tgStart = "fmtmarkunderline"
+                tgStart = "dordaraunderline"
             Case "s"
                 wordapp.Selection.Find.Font.strikethrough = True
                 wordapp.Selection.Find.Replacement.Font.strikethrough = False
-                tgStart = "fmtmarkstriketh"
+                tgStart = "dordarastriketh"
             Case "sup"
                 wordapp.Selection.Find.Font.Superscript = True
                 wordapp.Selection.Find.Replacement.Font.Superscript = False
-                tgStart = "fmtmarksup"
+                tgStart = "dordarasup"
             Case "sub"
                 wordapp.Selection.Find.Font.Subscript = True
                 wordapp.Selection.Find.Replacement.Font.Subscript = False
-                tgStart = "fmtmarksub"
+                tgStart = "dordarasub"
             Case Else
                 Exit Sub
         End Select
@@ -278,25 +278,25 @@ Module voorbewerken
         Select Case tg
             Case "sc"
                 wordapp.Selection.Find.Replacement.Font.smallcaps = True
-                tgStart = "fmtmarksmallcaps"
+                tgStart = "dordarasmallcaps"
             Case "i"
                 wordapp.Selection.Find.Replacement.Font.Italic = True
-                tgStart = "fmtmarkitalic"
+                tgStart = "dordaraitalic"
             Case "b"
                 wordapp.Selection.Find.Replacement.Font.Bold = True
-                tgStart = "fmtmarkbold"
+                tgStart = "dordarabold"
             Case "u"
                 wordapp.Selection.Find.Replacement.Font.Underline = True
-                tgStart = "fmtmarkunderline"
+                tgStart = "dordaraunderline"
             Case "s"
                 wordapp.Selection.Find.Replacement.Font.strikethrough = True
-                tgStart = "fmtmarkstriketh"
+                tgStart = "dordarastriketh"
             Case "sup"
                 wordapp.Selection.Find.Replacement.Font.Superscript = True
-                tgStart = "fmtmarksup"
+                tgStart = "dordarasup"
             Case "sub"
                 wordapp.Selection.Find.Replacement.Font.Subscript = True
-                tgStart = "fmtmarksub"
+                tgStart = "dordarasub"
             Case Else
                 Exit Sub
         End Select
@@ -1240,6 +1240,78 @@ Module voorbewerken
             ' stays as plain text.
             If fld.Type = Microsoft.Office.Interop.Word.WdFieldType.wdFieldTOC Then fld.Unlink()
         Next fld
+
+    End Sub
+
+    Public Sub check_textbox()
+
+        ' htmlclean calls this without premacro, so the active document is searched rather than
+        ' worddoc. RemoveShapes leaves text boxes alone; each one is shown here and the user
+        ' either goes on with the procedure or aborts it.
+        VB1Abort = False
+        For Each s As Microsoft.Office.Interop.Word.Shape In wordapp.ActiveDocument.Shapes
+            If s.Type = Microsoft.Office.Core.MsoShapeType.msoTextBox Then
+                s.Select()
+                wordapp.ActiveWindow.ScrollIntoView(wordapp.Selection.Range, True)
+                SetCursorPos(True)
+                VB1UserInput()
+                If VB1Abort Then Exit For
+            End If
+        Next
+
+    End Sub
+
+    Public Sub remove_bookmarks()
+
+        Dim i As Integer
+        ' Hidden bookmarks, such as the _Toc ones of an unlinked table of contents, are removed
+        ' too. Deleting from the end keeps the remaining indexes valid, as in RemoveFrames.
+        worddoc.Bookmarks.ShowHidden = True
+        For i = worddoc.Bookmarks.Count To 1 Step -1
+            worddoc.Bookmarks(i).Delete()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Removes heading paragraphs (any outline level other than body text) that hold no text, so
+    ''' the export makes no empty headings or chapters of them.
+    ''' </summary>
+    Public Sub RemoveEmptyHeaderParagraphs()
+
+        Dim i As Integer
+        For i = worddoc.Paragraphs.Count To 1 Step -1
+            With worddoc.Paragraphs(i)
+                If .OutlineLevel <> Microsoft.Office.Interop.Word.WdOutlineLevel.wdOutlineLevelBodyText And Trim(.Range.Text) = vbCr Then .Range.Delete()
+            End With
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Cleanup: every style and all direct formatting are cleared from the main text, while the
+    ''' character formatting of LoadArrays survives as markers, as in premacro.
+    ''' </summary>
+    Public Sub cleancopy()
+
+        Dim resman As New System.Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCE1).Assembly)
+        Dim j As Integer
+
+        wordapp.ScreenUpdating = False
+        LoadArrays()
+        For j = 0 To UBound(CharFonts)
+            tag_formating(CharFonts(j))
+        Next
+
+        ' ClearFormatting sets the Normal style and removes paragraph and character formatting.
+        wordapp.Selection.WholeStory()
+        wordapp.Selection.ClearFormatting()
+
+        For j = 0 To UBound(CharFonts)
+            untag_formating(CharFonts(j))
+        Next
+        wordapp.Selection.HomeKey(Unit:=Microsoft.Office.Interop.Word.WdUnits.wdStory)
+        wordapp.ScreenUpdating = True
+
+        TDialog.TDialog.Show(resman.GetString("EndProc"), resman.GetString("CleanCopy"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
     End Sub
 

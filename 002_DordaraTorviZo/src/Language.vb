@@ -477,8 +477,8 @@ Public Module Language
         List_LCIDs = GetLCID()
         For Each LCID_Listed In List_LCIDs
             Dim Bleh = NativeNameLCID(LCID_Listed)
-            If Bleh <> "" Then
-                ' The same rule applies to native names: a repeated key makes Add throw.
+            If Bleh <> "" AndAlso Not LCIDs_SortByNative.ContainsKey(Bleh) Then
+                ' A repeated native name keeps the LCID enumerated first, as in GetLCID_ISO.
                 LCIDs_SortByNative.Add(Bleh, LCID_Listed)
             End If
         Next
