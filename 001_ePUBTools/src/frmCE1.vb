@@ -242,7 +242,7 @@ Public Class frmCE1
         Dim author As String = SecurityElement.Escape(tbAuthor.Text)
         Dim fileas As String = SecurityElement.Escape(If(tbFileAs.Text.Trim = "", tbAuthor.Text, tbFileAs.Text))
         Dim lang As String = System.Threading.Thread.CurrentThread.CurrentUICulture.Name
-        If ConfigOpt.GetBool("SetePUBLang") Then lang = Language.NameLCID(Language.GetLCID_English()(ConfigOpt.GetString("ePUBLang")))
+        If ConfigOpt.GetBool("SetePUBLang") Then lang = Language.NameLCID(Helper.LCID(ConfigOpt.GetString("ePUBLang")))
         If lang = "" Then lang = "en"
         Dim opf As New StringBuilder
         opf.AppendLine("<?xml version=""1.0"" encoding=""utf-8""?>")

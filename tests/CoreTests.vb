@@ -1,0 +1,38 @@
+Imports ePUBTools
+
+<Collection("AddIn")>
+Public Class CoreTests
+    Public Sub New(fixture As AddInFixture)
+    End Sub
+
+    <Fact>
+    Public Sub Start_writes_the_defaults_labels_the_ribbon_and_follows_the_documents()
+        Dim cfg As String = Path.Combine(AddInFixture.Home, "Dordara", "ePUBToolsSettings.xml")
+        Assert.True(File.Exists(cfg))
+        ConfigOpt.Initialize(cfg)
+        Assert.Equal("DordaraMark", ConfigOpt.GetString("MarkTag"))
+        Assert.Equal("Post OCR", AddInFixture.Ribbon.btnPostOCR.Label)
+        AddInFixture.CloseAll()
+        AddInFixture.OpenDocument("One paragraph.")
+        Assert.True(AddInFixture.Ribbon.btnPostOCR.Enabled)
+        AddInFixture.CloseAll()
+        Assert.False(AddInFixture.Ribbon.btnPostOCR.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub ConfigOpt_absent_keys_empty_integers_and_the_round_trip()
+        Dim cfg As String = Path.Combine(AddInFixture.Home, "config-test.xml")
+        ConfigOpt.Initialize(cfg)
+        Assert.Equal("", ConfigOpt.GetString("Absent"))
+        Assert.False(ConfigOpt.GetBool("Absent"))
+        ConfigOpt.SetString("Empty", "")
+        Assert.Equal(0, ConfigOpt.GetInteger("Empty"))
+        ConfigOpt.SetInteger("Added", 42)
+        ConfigOpt.SetBool("Flag", True)
+        ConfigOpt.Store()
+        ConfigOpt.Initialize(cfg)
+        Assert.Equal(42, ConfigOpt.GetInteger("Added"))
+        Assert.True(ConfigOpt.GetBool("Flag"))
+        ConfigOpt.Initialize(Helper.cfgFileName)
+    End Sub
+End Class
