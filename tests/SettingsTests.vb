@@ -1,0 +1,91 @@
+Imports ePUBTools
+
+<Collection("AddIn")>
+Public Class SettingsTests
+    Public Sub New(fixture As AddInFixture)
+    End Sub
+
+    ' Opens Settings from the ribbon (once the start-up has filled the fonts and languages), works
+    ' the dialog with the callback and presses Exit; an exception in the callback closes the dialog
+    ' and is thrown here.
+    Private Shared Sub RunSettings(work As Action(Of SettingsDialog))
+        Dim failure As Exception = Nothing
+        Dim deadline = Now.AddSeconds(30)
+        While Not AddInFixture.Ribbon.btnHTMLSettings.Enabled AndAlso Now < deadline
+            Threading.Thread.Sleep(100)
+        End While
+        Using New DialogDriver(New Action(Of Form)(Sub(f)
+                                                       Try
+                                                           work(CType(f, SettingsDialog))
+                                                           DialogDriver.Press(f, "btnExit")
+                                                       Catch ex As Exception
+                                                           failure = ex
+                                                           f.Close()
+                                                       End Try
+                                                   End Sub))
+            AddInFixture.Ribbon.btnHTMLSettings.PerformClick()
+        End Using
+        If failure IsNot Nothing Then Throw New Exception("In the settings dialog", failure)
+        ConfigOpt.Initialize(Helper.cfgFileName)
+    End Sub
+
+    <Fact>
+    Public Sub Settings_panes_show_the_stored_values_and_Exit_saves_a_change()
+        ConfigOpt.Initialize(Helper.cfgFileName)
+        Dim oldMarker As String = ConfigOpt.GetString("SplitMarker")
+        Dim shown As New Dictionary(Of Integer, Object)
+        Try
+            RunSettings(Sub(dlg)
+                            For i = 0 To 16
+                                dlg.lvOptions.Items(i).Selected = True
+                                Dim pane As Control = dlg.SettingPanel.Controls(0)
+                                shown(i) = pane.GetType().Name
+                                If i = 2 Then shown(i) = CType(pane, UC_preparation).cbFrames.Checked
+                                If i = 8 Then shown(i) = CType(pane, UC_tag).cbBold.Checked
+                                If i = 15 Then shown(i) = CType(pane, UC_equation).rbMML.Checked
+                                If i = 12 Then
+                                    shown(i) = CType(pane, UC_break).tbSplitMarker.Text
+                                    CType(pane, UC_break).tbSplitMarker.Text = "[[split]]"
+                                End If
+                            Next
+                        End Sub)
+            Assert.Equal("UC_CustomRibbon", shown(16))
+            Assert.Equal(ConfigOpt.GetBool("remFrames"), shown(2))
+            Assert.Equal(ConfigOpt.GetBool("tagbold"), shown(8))
+            Assert.Equal(oldMarker, shown(12))
+            Assert.Equal(ConfigOpt.GetString("StoreEquationsMethod") = "rbMML", shown(15))
+            Assert.Equal("[[split]]", ConfigOpt.GetString("SplitMarker"))
+        Finally
+            ConfigOpt.Initialize(Helper.cfgFileName)
+            ConfigOpt.SetString("SplitMarker", oldMarker)
+            ConfigOpt.Store()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Ribbon_pane_hides_a_button_and_moves_it_to_the_small_icons()
+        Dim symbol = AddInFixture.Ribbon.btnSymbol
+        Dim oldSize = symbol.ControlSize
+        Try
+            RunSettings(Sub(dlg)
+                            dlg.lvOptions.Items(16).Selected = True
+                            Dim pane = CType(dlg.SettingPanel.Controls(0), UC_CustomRibbon)
+                            pane.cbSymbol.Checked = True
+                            ' The drop that ends a drag from the normal list onto the small one.
+                            Dim drop = GetType(Control).GetMethod("OnDragDrop", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                            drop.Invoke(pane.lbSmall, {New DragEventArgs(New DataObject(DataFormats.StringFormat, pane.cbSymbol.Text), 0, 0, 0, DragDropEffects.All, DragDropEffects.All)})
+                        End Sub)
+            Assert.False(symbol.Visible)
+            Assert.Equal(Microsoft.Office.Core.RibbonControlSize.RibbonControlSizeRegular, symbol.ControlSize)
+            Assert.True(ConfigOpt.GetBool("btnSymbol"))
+            Assert.True(ConfigOpt.GetBool("btnSymbolS"))
+        Finally
+            ConfigOpt.Initialize(Helper.cfgFileName)
+            ConfigOpt.SetBool("btnSymbol", False)
+            ConfigOpt.SetBool("btnSymbolS", False)
+            ConfigOpt.Store()
+            symbol.Visible = True
+            symbol.ControlSize = oldSize
+        End Try
+    End Sub
+End Class
