@@ -7,6 +7,8 @@ Public Class DialogDriver
     Private ReadOnly handled As New HashSet(Of Form)
     Private WithEvents tick As New Timer With {.Interval = 150}
     Public ReadOnly Seen As New List(Of String)
+    ' Names of non-modal windows (such as frmUS1) that are answered like the modal ones.
+    Public ReadOnly Modeless As New List(Of String)
 
     Public Sub New(ParamArray steps() As Object)
         For Each s In steps
@@ -26,6 +28,14 @@ Public Class DialogDriver
         b.PerformClick()
     End Sub
 
+    ' Answers a file dialog (under Mono a FileDialog shows a Form): types the path and presses Open/Save.
+    Public Shared Function FileName(path As String) As Action(Of Form)
+        Return Sub(f)
+                   FindAll(Of ComboBox)(f).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                   FindAll(Of Button)(f).First(Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+               End Sub
+    End Function
+
     Public Shared Function FindAll(Of T As Control)(c As Control) As List(Of T)
         Dim found As New List(Of T)
         For Each child As Control In c.Controls
@@ -36,10 +46,12 @@ Public Class DialogDriver
     End Function
 
     Private Sub tick_Tick(sender As Object, e As EventArgs) Handles tick.Tick
-        Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso Not handled.Contains(f))
+        Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible AndAlso (f.Modal OrElse Modeless.Contains(f.Name)) AndAlso Not handled.Contains(f))
         If top Is Nothing OrElse answers.Count = 0 Then Return
         handled.Add(top)
-        Seen.Add(top.Text & ": " & String.Join(" | ", FindAll(Of Label)(top).Select(Function(l) l.Text)))
+        ' Mono's MessageBox (MsgBox) paints its text, which it keeps in msgbox_text, instead of a Label.
+        Dim boxText = top.GetType().GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)?.GetValue(top)
+        Seen.Add(top.Text & ": " & String.Join(" | ", FindAll(Of Label)(top).Select(Function(l) l.Text)) & boxText)
         answers.Dequeue()(top)
     End Sub
 

@@ -552,7 +552,7 @@ Partial Module OpenePUB
 
         Dim evaluator As MatchEvaluator = Function(match As Match)
                                               Dim relativeUri As String = match.Groups("value").Value
-                                              Dim absoluteUri As New Uri("http:\\dummy.com")
+                                              Dim absoluteUri As New Uri("http://dummy.com")
                                               If Uri.TryCreate(myurl, relativeUri, absoluteUri) Then
                                                   Dim name As String = match.Groups("name").Value
 
@@ -615,6 +615,8 @@ Partial Module OpenePUB
     End Sub
 
     Sub repair_images()
+        ' check_images calls this for the active document, which is the imported one only here.
+        Document = Helper.wordapp.ActiveDocument
         ' InlineShapes is 1-based.
         For i As Integer = 1 To Document.InlineShapes.Count
             ' LinkFormat is Nothing for pictures that are not linked. Pictures inserted through

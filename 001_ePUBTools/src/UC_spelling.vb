@@ -96,9 +96,9 @@ Public Class UC_spelling
     ''' </summary>
     Private Sub Combobox_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbFontName.SelectedValueChanged, cbHunspellLang.SelectedValueChanged
         If Preload = True Then
-            SettingsDialog.MonoFont = cbFontName.SelectedItem.ToString
+            If cbFontName.SelectedItem IsNot Nothing Then SettingsDialog.MonoFont = cbFontName.SelectedItem.ToString
             ShowExample()
-            SettingsDialog.SpellingLang = cbHunspellLang.SelectedItem.ToString
+            If cbHunspellLang.SelectedItem IsNot Nothing Then SettingsDialog.SpellingLang = cbHunspellLang.SelectedItem.ToString
         End If
     End Sub
 

@@ -188,6 +188,7 @@ Module forms
         vervang.VM4ANN = False
         vervang.VM4VOLG = False
         vervang.VM4IGNORE = False
+        vervang.VM4REPOCC = False
         myfrmVM4 = New frmVM4()
         myfrmVM4.Text = RM.GetString("zoekvervang")
         myfrmVM4.lblExpContent.Text = label

@@ -132,6 +132,8 @@ Public Class frmCE1
             html = html.Replace(m.Value, "<img src=""" & m.Groups(1).Value & """ />")
         Next
         html = Dordara.Helpers.HtmlUtility.adapt_images(html)
+        ' Attribute values quoted, as Word leaves some bare (width=40).
+        html = Regex.Replace(html, "<[^>]+>", Function(m As Match) Regex.Replace(m.Value, "(\s[\w:-]+)=([^\s""'>]+)", "$1=""$2"""))
         If epub3 And ConfigOpt.GetBool("MathML") Then
             For Each m As Match In Regex.Matches(html, "<img[^>]*src=""\.\./Images/(Equation\d+)\.svg""[^>]*>")
                 If htmlclean.Equationlist.ContainsKey(m.Groups(1).Value) Then html = html.Replace(m.Value, Regex.Replace(htmlclean.Equationlist(m.Groups(1).Value), "<math(?![^>]*xmlns=)", "<math xmlns=""http://www.w3.org/1998/Math/MathML"""))

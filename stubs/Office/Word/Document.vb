@@ -247,7 +247,7 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
         Public Function Undo(Optional Times As Object = Nothing) As Boolean
             If UndoText Is Nothing Then Return False
-            Main.T = New Text.StringBuilder(UndoText) : Main.F = UndoF : Main.Pf = UndoP : Main.Version += 1
+            Main.T = UndoText : Main.F = UndoF : Main.Pf = UndoP : Main.Version += 1
             UndoText = Nothing
             Dim r = Sel : r.SetRange(r.S, r.E)
             Return True

@@ -51,7 +51,7 @@ Namespace Microsoft.Office.Interop.Word
             End Sub
             Sub Finish()
                 If T.Length = 0 OrElse Not Story.IsMark(T(T.Length - 1)) Then Add(vbCr, If(F.LastOrDefault(), New CharFmt), New ParaFmt)
-                St.T = T : St.F = F : St.Pf = P : St.Version += 1
+                St.T = T.ToString() : St.F = F : St.Pf = P : St.Version += 1
                 For Each a In Later
                     a()
                 Next

@@ -24,6 +24,7 @@ Namespace Microsoft.Office.Interop.Word
         Private ChainOrigin As Range
         Private Wrapped As Boolean
         Private LastHit As Range
+        Private Cut, CutFrom As String
 
         Friend Sub New(app As Application, rng As Range)
             Me.App = app : Me.Rng = rng
@@ -154,11 +155,17 @@ Namespace Microsoft.Office.Interop.Word
         ' The first (or, backward, the last) hit inside [a, b).
         Private Function InScope(st As Story, rx As Regex, a As Integer, b As Integer, fwd As Boolean) As Hit
             If fwd Then Return FirstHit(st, rx, a, b)
-            Dim last As Hit = Nothing, p = a
+            ' backward: the last hit of a window before b, widened until one is found
+            Dim w = 4096
             Do
-                Dim h = FirstHit(st, rx, p, b)
-                If h Is Nothing Then Return last
-                last = h : p = h.Index + Math.Max(h.Length, 1)
+                Dim last As Hit = Nothing, p = Math.Max(a, b - w)
+                Do
+                    Dim h = FirstHit(st, rx, p, b)
+                    If h Is Nothing Then Exit Do
+                    last = h : p = h.Index + Math.Max(h.Length, 1)
+                Loop
+                If last IsNot Nothing OrElse b - w <= a Then Return last
+                w *= 8
             Loop
         End Function
 
@@ -185,6 +192,11 @@ Namespace Microsoft.Office.Interop.Word
                 Return Nothing
             End If
             Dim s = st.Str()
+            ' a search that must end by b does not look further than the character after b
+            If b + 1 < s.Length Then
+                If CutFrom IsNot s OrElse Cut.Length <> b + 1 Then CutFrom = s : Cut = s.Substring(0, b + 1)
+                s = Cut
+            End If
             Dim m = rx.Match(s, Math.Min(p, s.Length))
             While m.Success AndAlso m.Index < b
                 If m.Length > 0 AndAlso m.Index + m.Length <= b AndAlso Enumerable.Range(m.Index, m.Length).All(fits) Then Return New Hit With {.Index = m.Index, .Length = m.Length, .M = m}
@@ -360,7 +372,8 @@ Namespace Microsoft.Office.Interop.Word
                         Continue While
                     End If
                     k += 1
-                    If Not MatchWildcards Then sb.Append(one(c)) : Continue While
+                    ' Without wildcards a typed straight quote also finds the curly ones, as in Word.
+                    If Not MatchWildcards Then sb.Append(If(c = "'"c, "['\u2018\u2019]", If(c = """"c, "[""\u201C\u201D]", one(c)))) : Continue While
                     Select Case c
                         Case "\"c
                             If k < t.Length Then sb.Append(one(t(k))) : k += 1

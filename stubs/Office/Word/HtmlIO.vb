@@ -50,7 +50,7 @@ Namespace Microsoft.Office.Interop.Word
                     Case "sup" : nf.Superscript = True
                     Case "sub" : nf.Subscript = True
                     Case "code", "pre", "tt", "kbd" : nf.Name = "Courier New"
-                    Case "a" : If n.GetAttributeValue("href", "") <> "" Then nf.Link = HtmlEntity.DeEntitize(n.GetAttributeValue("href", ""))
+                    Case "a" : If n.GetAttributeValue("href", "") <> "" Then nf.Link = HtmlEntity.DeEntitize(n.GetAttributeValue("href", "")) : If nf.Link.StartsWith("file:") Then nf.Link = Uri.UnescapeDataString(nf.Link)
                 End Select
                 For Each decl In n.GetAttributeValue("style", "").Split(";"c)
                     Dim kv = decl.Split({":"c}, 2)
@@ -94,6 +94,7 @@ Namespace Microsoft.Office.Interop.Word
                         Case "br" : AddText(ChrW(11), f, True)
                         Case "img"
                             Dim src = Uri.UnescapeDataString(HtmlEntity.DeEntitize(c.GetAttributeValue("src", "")))
+                            If src.StartsWith("file:") Then src = New Uri(src).LocalPath
                             If src <> "" Then
                                 Dim path = If(IO.Path.IsPathRooted(src), src, IO.Path.GetFullPath(IO.Path.Combine(Dir, src.Replace("\", "/"))))
                                 Dim pic As New InlineShape With {.LinkPath = path, .SaveWithDoc = False, .Ext = IO.Path.GetExtension(path), .AlternativeText = c.GetAttributeValue("alt", "")}

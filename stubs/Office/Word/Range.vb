@@ -57,7 +57,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Public Property Text As String
             Get
-                Return St.T.ToString(S, E - S)
+                Return St.T.Substring(S, E - S)
             End Get
             Set(value As String)
                 Dim n = If(value, "").Length

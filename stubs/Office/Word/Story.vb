@@ -61,7 +61,7 @@ Namespace Microsoft.Office.Interop.Word
     Friend Class Story
         Friend Doc As Document
         Friend Type As WdStoryType
-        Friend T As New StringBuilder
+        Friend T As String = vbCr
         Friend F As New List(Of CharFmt)
         Friend Pf As New List(Of ParaFmt)
         Friend Objs As New List(Of Object)
@@ -73,7 +73,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Sub New(doc As Document, type As WdStoryType)
             Me.Doc = doc : Me.Type = type
-            T.Append(vbCr) : F.Add(New CharFmt) : Pf.Add(New ParaFmt)
+            F.Add(New CharFmt) : Pf.Add(New ParaFmt)
         End Sub
 
         ReadOnly Property Length As Integer
@@ -82,11 +82,8 @@ Namespace Microsoft.Office.Interop.Word
             End Get
         End Property
 
-        Private StrCache As String
-        Private StrVer As Integer = -1
         Function Str() As String
-            If StrVer <> Version OrElse StrCache Is Nothing Then StrCache = T.ToString() : StrVer = Version
-            Return StrCache
+            Return T
         End Function
 
         Shared Function IsMark(c As Char) As Boolean
@@ -189,21 +186,21 @@ Namespace Microsoft.Office.Interop.Word
             If eds.Count = 0 Then Return
             If eds.Count = 1 Then
                 Dim ed = eds(0)
-                T.Remove(ed.S, ed.E - ed.S).Insert(ed.S, ed.Text)
+                T = T.Remove(ed.S, ed.E - ed.S).Insert(ed.S, ed.Text)
                 F.RemoveRange(ed.S, ed.E - ed.S) : F.InsertRange(ed.S, ed.F)
                 Pf.RemoveRange(ed.S, ed.E - ed.S) : Pf.InsertRange(ed.S, ed.P)
             Else
                 Dim nt As New StringBuilder(len), nf As New List(Of CharFmt)(len), np As New List(Of ParaFmt)(len)
                 Dim pos = 0
                 For Each ed In eds
-                    nt.Append(T.ToString(pos, ed.S - pos)).Append(ed.Text)
+                    nt.Append(T, pos, ed.S - pos).Append(ed.Text)
                     nf.AddRange(F.GetRange(pos, ed.S - pos)) : nf.AddRange(ed.F)
                     np.AddRange(Pf.GetRange(pos, ed.S - pos)) : np.AddRange(ed.P)
                     pos = ed.E
                 Next
-                nt.Append(T.ToString(pos, len - pos))
+                nt.Append(T, pos, len - pos)
                 nf.AddRange(F.GetRange(pos, len - pos)) : np.AddRange(Pf.GetRange(pos, len - pos))
-                T = nt : F = nf : Pf = np
+                T = nt.ToString() : F = nf : Pf = np
             End If
             Version += 1 : Doc.Saved = False
             Dim starts = eds.Select(Function(x) x.S).ToArray()

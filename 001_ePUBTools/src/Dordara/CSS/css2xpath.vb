@@ -5,17 +5,19 @@ Namespace DordaraCSS
 
         ''' <summary>
         ''' Turns one CSS selector into the XPath that HtmlAgilityPack selects with: type, universal,
-        ''' class, id and attribute selectors, joined by descendant (space) and child (&gt;)
-        ''' combinators. Other pseudo-classes and pseudo-elements are kept as they are.
+        ''' class, id and attribute selectors, joined by descendant (space), child (&gt;) and sibling
+        ''' (+ ~) combinators. Other pseudo-classes and pseudo-elements are kept as text in a test that
+        ''' selects nothing, so the caller can still skip them by name.
         ''' </summary>
         Public Function Transform(ByVal selector As String) As String
             Dim xpath As String = "//"
             Dim element As String = ""
             Dim predicates As String = ""
-            For Each token As Match In Regex.Matches(selector.Trim, "\s*>\s*|\s+|\*|-?[A-Za-z_][\w-]*|\.[\w-]+|#[\w-]+|\[[^\]]+\]|::?[\w-]+(\([^)]*\))?|[+~]")
-                Dim t As String = token.Value
-                If t.Trim = ">" OrElse t.Trim = "" Then
-                    xpath &= If(element = "", "*", element) & predicates & If(t.Trim = ">", "/", "//")
+            For Each token As Match In Regex.Matches(selector.Trim, "\s*[>+~]\s*|\s+|\*|-?[A-Za-z_][\w-]*|\.[\w-]+|#[\w-]+|\[[^\]]+\]|::?[\w-]+(\([^)]*\))?")
+                Dim t As String = token.Value.Trim
+                If t = "" OrElse ">+~".Contains(t) Then
+                    xpath &= If(element = "", "*", element) & predicates
+                    xpath &= If(t = ">", "/", If(t = "+", "/following-sibling::*[1]/self::", If(t = "~", "/following-sibling::", "//")))
                     element = ""
                     predicates = ""
                 ElseIf t.StartsWith(".") Then
@@ -26,9 +28,9 @@ Namespace DordaraCSS
                     predicates &= "[" & AttributeTest(t.Substring(1, t.Length - 2)) & "]"
                 ElseIf t = ":first-child" Then
                     predicates &= "[not(preceding-sibling::*)]"
-                ElseIf t.StartsWith(":") OrElse t = "*" Then
-                    predicates &= If(t = "*", "", t)
-                Else
+                ElseIf t.StartsWith(":") Then
+                    predicates &= "['" & t.Replace("'", "") & "'='']"
+                ElseIf t <> "*" Then
                     element = t.ToLower
                 End If
             Next
