@@ -1,0 +1,60 @@
+Imports ePUBTools
+
+<Collection("AddIn")>
+Public Class SpellingTests
+    Public Sub New(fixture As AddInFixture)
+    End Sub
+
+    ' Opens the spelling checker on a document with known misspellings, with the engine given
+    ' (True = Word's), Debian's en_US as the Hunspell language and an empty default user dictionary.
+    Private Shared Function Check(wordEngine As Boolean) As frmCS1
+        AddInFixture.CloseAll()
+        For Each ext In {".aff", ".dic"}
+            File.Copy("/usr/share/hunspell/en_US" & ext, Helper.LangDir & "en_US" & ext, True)
+        Next
+        File.WriteAllText(Helper.UserDicDirH & "default.dic", "", Text.Encoding.Unicode)
+        ConfigOpt.Initialize(Helper.cfgFileName)
+        ConfigOpt.SetBool("SpellingEngine", wordEngine)
+        ConfigOpt.SetString("SpellingLang", "en_US")
+        ConfigOpt.Store()
+        AddInFixture.OpenDocument("Teh cat sat on teh mat." & vbCr & "Teh dog barkd at the cat.")
+        AddInFixture.Ribbon.btnSpellCheck.PerformClick()
+        Dim f = Application.OpenForms.OfType(Of frmCS1)().Single()
+        Assert.EndsWith(If(wordEngine, "Word", "Hunspell"), f.lblSpellingEngine.Text)
+        Return f
+    End Function
+
+    Private Shared Function Listed(f As frmCS1) As String
+        Return String.Join(", ", f.lstWoord.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & " " & i.SubItems(1).Text))
+    End Function
+
+    <Fact>
+    Public Sub Spelling_with_Words_engine_lists_the_misspellings_and_replaces_the_whole_words()
+        Dim f = Check(True)
+        Assert.Equal("barkd 1, teh 1, Teh 2", Listed(f))
+        f.lstWoord.Items(1).Selected = True
+        Assert.Contains("the", f.lbSuggestions.Items.Cast(Of String))
+        f.lbSuggestions.SelectedItem = "the"
+        Using New DialogDriver("OK")
+            f.btnReplace.PerformClick()
+        End Using
+        Assert.Equal("barkd 1, Teh 2", Listed(f))
+        Assert.Equal("Teh cat sat on the mat." & vbCr & "Teh dog barkd at the cat." & vbCr, AddInFixture.App.ActiveDocument.Content.Text)
+        f.btnExit.PerformClick()
+        AddInFixture.CloseAll()
+    End Sub
+
+    <Fact>
+    Public Sub Spelling_with_Hunspell_counts_without_case_and_adds_to_the_user_dictionary()
+        Dim f = Check(False)
+        f.cbCaseSensitive.Checked = False
+        Assert.Equal("barkd 1, teh 3", Listed(f))
+        f.lstWoord.Items(0).Selected = True
+        Assert.Contains("barked", f.lbSuggestions.Items.Cast(Of String))
+        f.btnAddToDic.PerformClick()
+        Assert.Equal("teh 3", Listed(f))
+        f.btnExit.PerformClick()
+        Assert.Equal({"barkd"}, File.ReadAllLines(Helper.UserDicDirH & "default.dic"))
+        AddInFixture.CloseAll()
+    End Sub
+End Class
