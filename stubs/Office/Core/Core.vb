@@ -2,22 +2,15 @@
 ' language settings the add-in uses.
 Namespace Microsoft.Office.Core
     Public Enum MsoEncoding
-        msoEncodingWestern = 1252
         msoEncodingUTF8 = 65001
     End Enum
     Public Enum MsoAppLanguageID
-        msoLanguageIDInstall = 1
         msoLanguageIDUI = 2
-        msoLanguageIDHelp = 3
     End Enum
     Public Enum MsoShapeType
         msoAutoShape = 1
         msoPicture = 13
         msoTextBox = 17
-    End Enum
-    Public Enum MsoTriState
-        msoFalse = 0
-        msoTrue = -1
     End Enum
     Public Enum RibbonControlSize
         RibbonControlSizeRegular = 0

@@ -15,7 +15,6 @@ Namespace Microsoft.Office.Interop.Word
         Public Property ScreenUpdating As Boolean = True
         Public Property Visible As Boolean = True
         Public Property CheckLanguage As Boolean = True
-        Public Property DisplayAlerts As Integer
 
         Public Sub New()
             SelFind = New Find(Me, Nothing)
@@ -31,11 +30,6 @@ Namespace Microsoft.Office.Interop.Word
         Public ReadOnly Property Application As Application
             Get
                 Return Me
-            End Get
-        End Property
-        Public ReadOnly Property Name As String
-            Get
-                Return "Microsoft Word"
             End Get
         End Property
         Public ReadOnly Property Documents As Documents
@@ -61,8 +55,7 @@ Namespace Microsoft.Office.Interop.Word
         End Property
         Default Public ReadOnly Property International(Index As WdInternationalIndex) As Object
             Get
-                Dim c = Globalization.CultureInfo.CurrentCulture
-                Return If(Index = WdInternationalIndex.wdListSeparator, c.TextInfo.ListSeparator, c.NumberFormat.NumberDecimalSeparator)
+                Return Globalization.CultureInfo.CurrentCulture.TextInfo.ListSeparator
             End Get
         End Property
         Public ReadOnly Property WordBasic As Object
@@ -86,16 +79,12 @@ Namespace Microsoft.Office.Interop.Word
 
     Public Class Options
         Public Property AutoFormatAsYouTypeReplaceQuotes As Boolean = True
-        Public Property AutoFormatReplaceQuotes As Boolean = True
         Public Property IgnoreUppercase As Boolean = True
         Public Property IgnoreMixedDigits As Boolean = True
         Public Property IgnoreInternetAndFileAddresses As Boolean = True
         Public Property DefaultHighlightColorIndex As WdColorIndex = WdColorIndex.wdYellow
         Public Property Pagination As Boolean = True
         Public Property OMathCopyLF As Boolean
-        Public Property CheckSpellingAsYouType As Boolean = True
-        Public Property CheckGrammarAsYouType As Boolean = True
-        Public Property ReplaceSelection As Boolean = True
     End Class
 
     Public Class DefaultWebOptions
@@ -105,25 +94,11 @@ Namespace Microsoft.Office.Interop.Word
     Public Class Window
         Friend Doc As Document
         Public ReadOnly Property View As New View
-        Public Property Visible As Boolean = True
         Public ReadOnly Property Selection As Selection
             Get
                 Return Doc.Sel
             End Get
         End Property
-        Public ReadOnly Property Document As Document
-            Get
-                Return Doc
-            End Get
-        End Property
-        Public ReadOnly Property Caption As String
-            Get
-                Return Doc.Name
-            End Get
-        End Property
-        Public Sub Activate()
-            Doc.Activate()
-        End Sub
         ' Screen pixels of obj from the fixed layout (96 pixels to 72 points, 1.2 line heights).
         Public Sub GetPoint(ByRef ScreenPixelsLeft As Integer, ByRef ScreenPixelsTop As Integer, ByRef ScreenPixelsWidth As Integer, ByRef ScreenPixelsHeight As Integer, obj As Object)
             Dim r = DirectCast(obj, Range)
@@ -142,8 +117,6 @@ Namespace Microsoft.Office.Interop.Word
         Public Property Type As WdViewType = WdViewType.wdPrintView
         Public ReadOnly Property Zoom As New Zoom
         Public Property ShowHiddenText As Boolean
-        Public Property ShowFieldCodes As Boolean
-        Public Property ShowAll As Boolean
     End Class
 
     Public Class Zoom

@@ -19,13 +19,11 @@ Namespace Microsoft.Office.Interop.Word
         Friend ShowCodes As Boolean
         Private _fullName As String
         Private UndoText As String, UndoF As List(Of CharFmt), UndoP As List(Of ParaFmt)
-        Public Property Saved As Boolean = True
+        Friend Saved As Boolean = True
         Public Property TrackRevisions As Boolean
         Public Property ShowRevisions As Boolean = True
         Public Property SaveEncoding As Core.MsoEncoding = Core.MsoEncoding.msoEncodingUTF8
-        Public Property ReadOnlyRecommended As Boolean
         Public Property ProtectionType As WdProtectionType = WdProtectionType.wdNoProtection
-        Friend IsReadOnly As Boolean
 
         Friend Sub New(app As Application, name As String)
             Me.App = app : _fullName = name
@@ -37,11 +35,6 @@ Namespace Microsoft.Office.Interop.Word
             Next
         End Sub
 
-        Public ReadOnly Property Application As Application
-            Get
-                Return App
-            End Get
-        End Property
         Public ReadOnly Property FullName As String
             Get
                 Return _fullName
@@ -66,16 +59,6 @@ Namespace Microsoft.Office.Interop.Word
         Public ReadOnly Property Content As Range
             Get
                 Return New Range(Main, 0, Main.Length)
-            End Get
-        End Property
-        Public ReadOnly Property Characters As Characters
-            Get
-                Return Content.Characters
-            End Get
-        End Property
-        Public ReadOnly Property Words As Words
-            Get
-                Return Content.Words
             End Get
         End Property
         Public ReadOnly Property Paragraphs As Paragraphs
@@ -125,7 +108,7 @@ Namespace Microsoft.Office.Interop.Word
         End Property
         Public ReadOnly Property Footnotes As Footnotes
             Get
-                Return New Footnotes(Me, False, Nothing)
+                Return New Footnotes(Me, False)
             End Get
         End Property
         Public ReadOnly Property Endnotes As Endnotes
@@ -138,14 +121,6 @@ Namespace Microsoft.Office.Interop.Word
                 Return New Sections With {.Doc = Me}
             End Get
         End Property
-        Public ReadOnly Property PageSetup As PageSetup
-            Get
-                Return Setup
-            End Get
-        End Property
-        Friend Function PageSetupOf() As PageSetup
-            Return Setup
-        End Function
         Public ReadOnly Property Styles As Styles
             Get
                 Return New Styles With {.Doc = Me}
@@ -163,7 +138,7 @@ Namespace Microsoft.Office.Interop.Word
         End Property
         Public ReadOnly Property Bookmarks As Bookmarks
             Get
-                Return New Bookmarks(Me, Nothing)
+                Return New Bookmarks(Me)
             End Get
         End Property
         Public ReadOnly Property Frames As Frames
@@ -222,14 +197,7 @@ Namespace Microsoft.Office.Interop.Word
                           Optional SaveAsAOCELetter As Object = Nothing, Optional Encoding As Object = Nothing)
             Dim f = IO.Path.GetFullPath(CStr(If(FileName, _fullName)).Replace("\", "/"))
             Dim fmt = If(FileFormat Is Nothing, WdSaveFormat.wdFormatDocumentDefault, CType(FileFormat, WdSaveFormat))
-            Select Case fmt
-                Case WdSaveFormat.wdFormatFilteredHTML, WdSaveFormat.wdFormatHTML
-                    HtmlIO.Export(Me, f)
-                Case WdSaveFormat.wdFormatText
-                    IO.File.WriteAllText(f, Main.Str().Replace(vbCr, vbCrLf))
-                Case Else
-                    DocxIO.Save(Me, f)
-            End Select
+            If fmt = WdSaveFormat.wdFormatFilteredHTML Then HtmlIO.Export(Me, f) Else DocxIO.Save(Me, f)
             _fullName = f : Saved = True
         End Sub
         Public Sub Close(Optional SaveChanges As Object = Nothing, Optional OriginalFormat As Object = Nothing, Optional RouteDocument As Object = Nothing)
@@ -256,21 +224,14 @@ Namespace Microsoft.Office.Interop.Word
         Public Sub Protect(Type As WdProtectionType, Optional NoReset As Object = Nothing, Optional Password As Object = Nothing, Optional UseIRM As Object = Nothing, Optional EnforceStyleLock As Object = Nothing)
             ProtectionType = Type
         End Sub
-        Public Sub Unprotect(Optional Password As Object = Nothing)
-            ProtectionType = WdProtectionType.wdNoProtection
-        End Sub
         Public Sub DeleteAllComments()
             For Each c In CommentList.ToList()
                 c.Delete()
             Next
         End Sub
-        Public Sub AcceptAllRevisions()
-            Revisions.AcceptAll()
-        End Sub
     End Class
 
     Public Class Documents
-        Implements IEnumerable
         Friend App As Application
         Public ReadOnly Property Count As Integer
             Get
@@ -307,13 +268,9 @@ Namespace Microsoft.Office.Interop.Word
                 d.Main.Edit(0, 0, IO.File.ReadAllText(f).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr).TrimEnd(vbCr(0)))
             End If
             d.Saved = True
-            d.IsReadOnly = [ReadOnly] IsNot Nothing AndAlso CBool([ReadOnly])
             App.Docs.Add(d) : App.Active = d
             App.Opened(d)
             Return d
-        End Function
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return App.Docs.ToList().GetEnumerator()
         End Function
     End Class
 End Namespace

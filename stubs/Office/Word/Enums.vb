@@ -2,12 +2,9 @@
 Namespace Microsoft.Office.Interop.Word
     Public Enum WdUnits
         wdCharacter = 1
-        wdWord = 2
-        wdSentence = 3
         wdParagraph = 4
         wdLine = 5
         wdStory = 6
-        wdCell = 12
     End Enum
     Public Enum WdCollapseDirection
         wdCollapseEnd = 0
@@ -15,14 +12,12 @@ Namespace Microsoft.Office.Interop.Word
     End Enum
     Public Enum WdConstants
         wdUndefined = 9999999
-        wdToggle = 9999998
         wdForward = 1073741823
         wdBackward = -1073741823
     End Enum
     Public Enum WdFindWrap
         wdFindStop = 0
         wdFindContinue = 1
-        wdFindAsk = 2
     End Enum
     Public Enum WdReplace
         wdReplaceNone = 0
@@ -31,25 +26,17 @@ Namespace Microsoft.Office.Interop.Word
     End Enum
     Public Enum WdInformation
         wdHorizontalPositionRelativeToTextBoundary = 7
-        wdFirstCharacterLineNumber = 10
-        wdWithInTable = 12
     End Enum
     Public Enum WdInternationalIndex
         wdListSeparator = 17
-        wdDecimalSeparator = 18
     End Enum
     Public Enum WdStatistic
         wdStatisticWords = 0
-        wdStatisticLines = 1
-        wdStatisticPages = 2
-        wdStatisticCharacters = 3
         wdStatisticParagraphs = 4
     End Enum
     Public Enum WdViewType
         wdNormalView = 1
-        wdOutlineView = 2
         wdPrintView = 3
-        wdWebView = 6
     End Enum
     Public Enum WdNoteNumberStyle
         wdNoteNumberStyleArabic = 0
@@ -61,20 +48,14 @@ Namespace Microsoft.Office.Interop.Word
     End Enum
     Public Enum WdSaveOptions
         wdDoNotSaveChanges = 0
-        wdPromptToSaveChanges = -2
         wdSaveChanges = -1
     End Enum
     Public Enum WdSaveFormat
-        wdFormatDocument = 0
-        wdFormatText = 2
-        wdFormatHTML = 8
         wdFormatFilteredHTML = 10
-        wdFormatXMLDocument = 12
         wdFormatDocumentDefault = 16
     End Enum
     Public Enum WdOpenFormat
         wdOpenFormatAuto = 0
-        wdOpenFormatText = 4
         wdOpenFormatUnicodeText = 5
     End Enum
     Public Enum WdParagraphAlignment
@@ -89,28 +70,19 @@ Namespace Microsoft.Office.Interop.Word
     End Enum
     Public Enum WdListType
         wdListNoNumbering = 0
-        wdListListNumOnly = 1
         wdListBullet = 2
         wdListSimpleNumbering = 3
-        wdListOutlineNumbering = 4
     End Enum
     Public Enum WdInlineShapeType
-        wdInlineShapeEmbeddedOLEObject = 1
-        wdInlineShapeLinkedOLEObject = 2
         wdInlineShapePicture = 3
         wdInlineShapeLinkedPicture = 4
     End Enum
     Public Enum WdFieldType
         wdFieldEmpty = -1
-        wdFieldRef = 3
         wdFieldTOC = 13
-        wdFieldHyperlink = 88
     End Enum
     Public Enum WdProtectionType
         wdNoProtection = -1
-        wdAllowOnlyRevisions = 0
-        wdAllowOnlyComments = 1
-        wdAllowOnlyFormFields = 2
         wdAllowOnlyReading = 3
     End Enum
     Public Enum WdStoryType
@@ -131,30 +103,11 @@ Namespace Microsoft.Office.Interop.Word
         wdHeaderFooterFirstPage = 2
         wdHeaderFooterEvenPages = 3
     End Enum
-    Public Enum WdUnderline
-        wdUnderlineNone = 0
-        wdUnderlineSingle = 1
+    Public Enum WdOutlineLevel
+        wdOutlineLevelBodyText = 10
     End Enum
     Public Enum WdLanguageID
-        wdLanguageNone = 0
-        wdNoProofing = 1024
-        wdDutch = 1043
         wdEnglishUS = 1033
-        wdEnglishUK = 2057
-        wdFrench = 1036
-        wdGerman = 1031
-    End Enum
-    Public Enum WdOutlineLevel
-        wdOutlineLevel1 = 1
-        wdOutlineLevel2 = 2
-        wdOutlineLevel3 = 3
-        wdOutlineLevel4 = 4
-        wdOutlineLevel5 = 5
-        wdOutlineLevel6 = 6
-        wdOutlineLevel7 = 7
-        wdOutlineLevel8 = 8
-        wdOutlineLevel9 = 9
-        wdOutlineLevelBodyText = 10
     End Enum
     Public Enum WdStyleType
         wdStyleTypeParagraph = 1
@@ -165,12 +118,10 @@ Namespace Microsoft.Office.Interop.Word
     Public Enum WdBuiltinStyle
         wdStyleNormal = -1
         wdStyleHeading1 = -2
-        wdStyleHeading2 = -3
-        wdStyleHeading3 = -4
+        wdStyleHeading6 = -7
     End Enum
     Public Enum WdColorIndex
         wdNoHighlight = 0
-        wdAuto = 0
         wdBlack = 1
         wdBlue = 2
         wdTurquoise = 3
@@ -178,7 +129,6 @@ Namespace Microsoft.Office.Interop.Word
         wdPink = 5
         wdRed = 6
         wdYellow = 7
-        wdWhite = 8
         wdDarkBlue = 9
         wdTeal = 10
         wdGreen = 11

@@ -55,20 +55,8 @@ Namespace Microsoft.Office.Interop.Word
             ChainSig = Nothing
         End Sub
 
-        Public Function Execute(Optional FindText As Object = Nothing, Optional MatchCase As Object = Nothing, Optional MatchWholeWord As Object = Nothing,
-                                Optional MatchWildcards As Object = Nothing, Optional MatchSoundsLike As Object = Nothing, Optional MatchAllWordForms As Object = Nothing,
-                                Optional Forward As Object = Nothing, Optional Wrap As Object = Nothing, Optional Format As Object = Nothing,
-                                Optional ReplaceWith As Object = Nothing, Optional Replace As Object = Nothing) As Boolean
-            If FindText IsNot Nothing Then Text = CStr(FindText)
-            If MatchCase IsNot Nothing Then Me.MatchCase = CBool(MatchCase)
-            If MatchWholeWord IsNot Nothing Then Me.MatchWholeWord = CBool(MatchWholeWord)
-            If MatchWildcards IsNot Nothing Then Me.MatchWildcards = CBool(MatchWildcards)
-            If Forward IsNot Nothing Then Me.Forward = CBool(Forward)
-            If Wrap IsNot Nothing Then Me.Wrap = CType(Wrap, WdFindWrap)
-            If Format IsNot Nothing Then _format = CBool(Format)
-            If ReplaceWith IsNot Nothing Then Replacement.Text = CStr(ReplaceWith)
-            Dim mode = If(Replace Is Nothing, WdReplace.wdReplaceNone, CType(Replace, WdReplace))
-
+        Public Function Execute(Optional Replace As WdReplace = WdReplace.wdReplaceNone) As Boolean
+            Dim mode = Replace
             Dim target As Range = If(Rng, App.Selection)
             Dim st = target.St
             Dim rx = BuildRegex()

@@ -15,16 +15,6 @@ Namespace Microsoft.Office.Interop.Word
                 Return Items(CInt(Index) - 1)
             End Get
         End Property
-        Public ReadOnly Property First As T
-            Get
-                Return Items.First()
-            End Get
-        End Property
-        Public ReadOnly Property Last As T
-            Get
-                Return Items.Last()
-            End Get
-        End Property
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Items.GetEnumerator()
         End Function
@@ -71,19 +61,11 @@ Namespace Microsoft.Office.Interop.Word
             Return New Cell With {.Tbl = Me, .RowIndex = Row, .ColumnIndex = Column}
         End Function
         Public ReadOnly Property Borders As New Borders
-        Public Property Style As Object
-        Public Sub Delete()
-            Range.Delete()
-        End Sub
-        Public Sub [Select]()
-            Range.Select()
-        End Sub
     End Class
 
     Public Class Borders
         Public Property InsideLineStyle As WdLineStyle = WdLineStyle.wdLineStyleSingle
         Public Property OutsideLineStyle As WdLineStyle = WdLineStyle.wdLineStyleSingle
-        Public Property Enable As Integer = -1
     End Class
 
     Public Class Tables
@@ -127,26 +109,11 @@ Namespace Microsoft.Office.Interop.Word
 
     Public Class Row
         Friend Tbl As Table
-        Public Property Index As Integer
+        Friend Index As Integer
         Friend Function Bounds() As Tuple(Of Integer, Integer)
             Dim r = Tbl.Grid()(Index - 1)
             Return Tuple.Create(r.First().Item1, r.Last().Item2 + 1)
         End Function
-        Public ReadOnly Property Range As Range
-            Get
-                Dim b = Bounds()
-                Return New Range(Tbl.St, b.Item1, b.Item2)
-            End Get
-        End Property
-        Public ReadOnly Property Cells As WordCollection(Of Cell)
-            Get
-                Dim l As New WordCollection(Of Cell)
-                For c = 1 To Tbl.Grid()(Index - 1).Count
-                    l.Items.Add(Tbl.Cell(Index, c))
-                Next
-                Return l
-            End Get
-        End Property
         Public Sub Delete()
             Dim b = Bounds()
             Tbl.St.Edit(b.Item1, b.Item2, "")
@@ -164,16 +131,6 @@ Namespace Microsoft.Office.Interop.Word
         Default Public ReadOnly Property Item(Index As Integer) As Row
             Get
                 Return New Row With {.Tbl = Tbl, .Index = Index}
-            End Get
-        End Property
-        Public ReadOnly Property First As Row
-            Get
-                Return Item(1)
-            End Get
-        End Property
-        Public ReadOnly Property Last As Row
-            Get
-                Return Item(Count)
             End Get
         End Property
         ' A new row like the last one, at the end of the table (or before BeforeRow).
@@ -197,15 +154,10 @@ Namespace Microsoft.Office.Interop.Word
 
     Public Class Column
         Friend Tbl As Table
-        Public Property Index As Integer
-        Public Sub Delete()
-            Dim eds = Tbl.Grid().Where(Function(r) r.Count >= Index).Select(Function(r) New Story.EditItem With {.S = r(Index - 1).Item1, .E = r(Index - 1).Item2, .Text = ""}).ToList()
-            Tbl.St.ApplyEdits(eds)
-        End Sub
+        Friend Index As Integer
     End Class
 
     Public Class Columns
-        Implements IEnumerable
         Friend Tbl As Table
         Public ReadOnly Property Count As Integer
             Get
@@ -229,15 +181,11 @@ Namespace Microsoft.Office.Interop.Word
             Tbl.St.ApplyEdits(eds)
             Return New Column With {.Tbl = Tbl, .Index = Math.Min(idx, Count)}
         End Function
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Enumerable.Range(1, Count).Select(Function(i) Item(i)).ToList().GetEnumerator()
-        End Function
     End Class
 
     Public Class Cell
         Friend Tbl As Table
-        Public Property RowIndex As Integer
-        Public Property ColumnIndex As Integer
+        Friend RowIndex, ColumnIndex As Integer
         Public ReadOnly Property Range As Range
             Get
                 Dim c = Tbl.Grid()(RowIndex - 1)(ColumnIndex - 1)
@@ -254,9 +202,9 @@ Namespace Microsoft.Office.Interop.Word
         Friend Ext As String = ".png"
         Friend LinkPath As String
         Friend SaveWithDoc As Boolean = True
-        Public Property Width As Single = 100
-        Public Property Height As Single = 100
-        Public Property AlternativeText As String = ""
+        Friend Width As Single = 100
+        Friend Height As Single = 100
+        Friend AlternativeText As String = ""
         Public ReadOnly Property Range As Range
             Get
                 Return R.Duplicate()
@@ -296,18 +244,10 @@ Namespace Microsoft.Office.Interop.Word
                 If value Then Pic.Data = Pic.Bytes()
             End Set
         End Property
-        Public ReadOnly Property SourceFullName As String
-            Get
-                Return Pic.LinkPath
-            End Get
-        End Property
         Public Sub BreakLink()
             Pic.Data = Pic.Bytes()
             If Pic.Data Is Nothing Then Throw New System.Runtime.InteropServices.COMException("The linked file is not available: " & Pic.LinkPath)
             Pic.LinkPath = Nothing
-        End Sub
-        Public Sub Update()
-            Pic.Data = Nothing : Pic.Data = Pic.Bytes()
         End Sub
     End Class
 
@@ -328,11 +268,6 @@ Namespace Microsoft.Office.Interop.Word
                 Return St.Str().Trim().Length > 0
             End Get
         End Property
-        Public ReadOnly Property TextRange As Range
-            Get
-                Return New Range(St, 0, St.Length - 1)
-            End Get
-        End Property
     End Class
 
     ' A floating shape: a text box (with its own story) or a picture, anchored in the main text.
@@ -341,9 +276,8 @@ Namespace Microsoft.Office.Interop.Word
         Friend AnchorR As Range
         Friend Frame As TextFrame
         Friend Pic As InlineShape
-        Public Property Name As String = ""
-        Public Property Width As Single = 100
-        Public Property Height As Single = 100
+        Friend Width As Single = 100
+        Friend Height As Single = 100
         Public ReadOnly Property Type As Core.MsoShapeType
             Get
                 Return If(Frame IsNot Nothing, Core.MsoShapeType.msoTextBox, If(Pic IsNot Nothing, Core.MsoShapeType.msoPicture, Core.MsoShapeType.msoAutoShape))
@@ -354,11 +288,6 @@ Namespace Microsoft.Office.Interop.Word
                 Return If(Frame, New TextFrame With {.St = New Story(Doc, WdStoryType.wdTextFrameStory)})
             End Get
         End Property
-        Public ReadOnly Property Anchor As Range
-            Get
-                Return AnchorR.Duplicate()
-            End Get
-        End Property
         Public Function ConvertToInlineShape() As InlineShape
             If Pic Is Nothing Then Throw New System.Runtime.InteropServices.COMException("This shape cannot be converted to an inline shape.")
             Dim p = AnchorR.St.Edit(AnchorR.S, AnchorR.S, ChrW(1))
@@ -367,9 +296,6 @@ Namespace Microsoft.Office.Interop.Word
             Doc.ShapeList.Remove(Me)
             Return Pic
         End Function
-        Public Sub Delete()
-            Doc.ShapeList.Remove(Me)
-        End Sub
         Public Sub [Select]()
             AnchorR.Select()
         End Sub
@@ -383,12 +309,6 @@ Namespace Microsoft.Office.Interop.Word
                 Return Doc.ShapeList.Count
             End Get
         End Property
-        Default Public ReadOnly Property Item(Index As Object) As Shape
-            Get
-                If TypeOf Index Is String Then Return Doc.ShapeList.First(Function(s) s.Name = CStr(Index))
-                Return Doc.ShapeList(CInt(Index) - 1)
-            End Get
-        End Property
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Doc.ShapeList.ToList().GetEnumerator()
         End Function
@@ -396,11 +316,6 @@ Namespace Microsoft.Office.Interop.Word
 
     Public Class Frame
         Friend R As Range
-        Public ReadOnly Property Range As Range
-            Get
-                Return R.Duplicate()
-            End Get
-        End Property
         ' Removes the frame; its text stays in the flow.
         Public Sub Delete()
             For Each p In R.St.ParasIn(R.S, R.E)
@@ -431,17 +346,7 @@ Namespace Microsoft.Office.Interop.Word
         Friend Code As String = ""
         Public ReadOnly Property Type As WdFieldType
             Get
-                Select Case Code.Trim().Split(" "c)(0).ToUpper()
-                    Case "TOC" : Return WdFieldType.wdFieldTOC
-                    Case "HYPERLINK" : Return WdFieldType.wdFieldHyperlink
-                    Case "REF" : Return WdFieldType.wdFieldRef
-                    Case Else : Return WdFieldType.wdFieldEmpty
-                End Select
-            End Get
-        End Property
-        Public ReadOnly Property Result As Range
-            Get
-                Return R.Duplicate()
+                Return If(Code.Trim().Split(" "c)(0).ToUpper() = "TOC", WdFieldType.wdFieldTOC, WdFieldType.wdFieldEmpty)
             End Get
         End Property
         Public Sub [Select]()
@@ -451,12 +356,6 @@ Namespace Microsoft.Office.Interop.Word
         Public Sub Unlink()
             R.St.Objs.Remove(Me)
         End Sub
-        Public Sub Delete()
-            R.St.Objs.Remove(Me) : R.Delete()
-        End Sub
-        Public Function Update() As Boolean
-            Return True
-        End Function
     End Class
 
     Public Class Fields
@@ -469,23 +368,10 @@ Namespace Microsoft.Office.Interop.Word
         Public Sub ToggleShowCodes()
             St.Doc.ShowCodes = Not St.Doc.ShowCodes
         End Sub
-        Public Sub Unlink()
-            For Each f In Items
-                f.Unlink()
-            Next
-        End Sub
-        Public Function Update() As Integer
-            Return 0
-        End Function
     End Class
 
     Public Class Hyperlink
         Friend R As Range
-        Public ReadOnly Property Range As Range
-            Get
-                Return R.Duplicate()
-            End Get
-        End Property
         ' The link target is kept as address#subaddress.
         Public Property Address As String
             Get
@@ -496,28 +382,12 @@ Namespace Microsoft.Office.Interop.Word
                 R.St.ChangeFmt(R.S, R.E, Sub(f) f.Link = value & If(sa = "", "", "#" & sa))
             End Set
         End Property
-        Public Property SubAddress As String
+        Public ReadOnly Property SubAddress As String
             Get
                 Dim l = R.St.F(R.S).Link
                 Return If(l.Contains("#"), l.Substring(l.IndexOf("#"c) + 1), "")
             End Get
-            Set(value As String)
-                Dim a = Address
-                R.St.ChangeFmt(R.S, R.E, Sub(f) f.Link = a & If(value = "", "", "#" & value))
-            End Set
         End Property
-        Public Property TextToDisplay As String
-            Get
-                Return R.Text
-            End Get
-            Set(value As String)
-                Dim a = Address
-                R.Text = value : Address = a
-            End Set
-        End Property
-        Public Sub Delete()
-            R.St.ChangeFmt(R.S, R.E, Sub(f) f.Link = Nothing)
-        End Sub
     End Class
 
     Public Class Hyperlinks
@@ -560,27 +430,9 @@ Namespace Microsoft.Office.Interop.Word
     Public Class Bookmark
         Friend R As Range
         Friend Doc As Document
-        Public Property Name As String
-        Public ReadOnly Property Range As Range
-            Get
-                Return R.Duplicate()
-            End Get
-        End Property
-        Public ReadOnly Property Start As Integer
-            Get
-                Return R.S
-            End Get
-        End Property
-        Public ReadOnly Property [End] As Integer
-            Get
-                Return R.E
-            End Get
-        End Property
+        Friend Name As String
         Public Sub Delete()
             Doc.BookmarkList.Remove(Me)
-        End Sub
-        Public Sub [Select]()
-            R.Select()
         End Sub
     End Class
 
@@ -588,9 +440,9 @@ Namespace Microsoft.Office.Interop.Word
         Inherits WordCollection(Of Bookmark)
         Private Doc As Document
         Public Property ShowHidden As Boolean
-        Friend Sub New(doc As Document, r As Range)
+        Friend Sub New(doc As Document)
             Me.Doc = doc
-            Items = doc.BookmarkList.Where(Function(b) r Is Nothing OrElse b.R.St Is r.St AndAlso b.R.S < Math.Max(r.E, r.S + 1) AndAlso b.R.E >= r.S).OrderBy(Function(b) b.R.S).ToList()
+            Items = doc.BookmarkList.OrderBy(Function(b) b.R.S).ToList()
         End Sub
         Default Public Overrides ReadOnly Property Item(Index As Object) As Bookmark
             Get
@@ -598,9 +450,6 @@ Namespace Microsoft.Office.Interop.Word
                 Return Items(CInt(Index) - 1)
             End Get
         End Property
-        Public Function Exists(Name As String) As Boolean
-            Return Items.Any(Function(b) b.Name = Name)
-        End Function
         Public Function Add(Name As String, Optional Range As Object = Nothing) As Bookmark
             Dim r = If(TryCast(Range, Range), Doc.Sel.Range)
             Doc.BookmarkList.RemoveAll(Function(x) x.Name = Name)
@@ -628,14 +477,6 @@ Namespace Microsoft.Office.Interop.Word
                 Return New Range(N.St, 0, N.St.Length - 1)
             End Get
         End Property
-        Public ReadOnly Property Reference As Range
-            Get
-                Return N.Ref.Duplicate()
-            End Get
-        End Property
-        Public Sub Delete()
-            N.Ref.Delete()
-        End Sub
     End Class
 
     Public Class Endnote
@@ -646,9 +487,9 @@ Namespace Microsoft.Office.Interop.Word
         Inherits WordCollection(Of Footnote)
         Protected Doc As Document
         Protected IsEnd As Boolean
-        Friend Sub New(doc As Document, isEnd As Boolean, r As Range)
+        Friend Sub New(doc As Document, isEnd As Boolean)
             Me.Doc = doc : Me.IsEnd = isEnd
-            For Each n In doc.NoteList.Where(Function(x) x.Alive() AndAlso x.IsEnd = isEnd AndAlso (r Is Nothing OrElse x.Ref.S >= r.S AndAlso x.Ref.S < r.E)).OrderBy(Function(x) x.Ref.S)
+            For Each n In doc.NoteList.Where(Function(x) x.Alive() AndAlso x.IsEnd = isEnd).OrderBy(Function(x) x.Ref.S)
                 Items.Add(If(isEnd, New Endnote With {.N = n}, New Footnote With {.N = n}))
             Next
         End Sub
@@ -658,19 +499,12 @@ Namespace Microsoft.Office.Interop.Word
                 n.N.IsEnd = Not IsEnd
             Next
         End Sub
-        Public Function Add(Range As Range, Optional Reference As Object = Nothing, Optional Text As Object = Nothing) As Footnote
-            Dim p = Range.St.Edit(Range.E, Range.E, ChrW(2))
-            Dim n As New NoteData With {.Ref = New Range(Range.St, p, p + 1), .St = New Story(Doc, If(IsEnd, WdStoryType.wdEndnotesStory, WdStoryType.wdFootnotesStory)), .IsEnd = IsEnd}
-            If Text IsNot Nothing Then n.St.Edit(0, 0, CStr(Text))
-            Doc.NoteList.Add(n)
-            Return If(IsEnd, New Endnote With {.N = n}, New Footnote With {.N = n})
-        End Function
     End Class
 
     Public Class Endnotes
         Inherits Footnotes
         Friend Sub New(doc As Document)
-            MyBase.New(doc, True, Nothing)
+            MyBase.New(doc, True)
         End Sub
         Public Property NumberStyle As WdNoteNumberStyle
             Get
@@ -694,14 +528,14 @@ Namespace Microsoft.Office.Interop.Word
     Public Class HeaderFooter
         Friend St As Story
         Friend IsFooter As Boolean
-        Public Property Index As WdHeaderFooterIndex
-        Public Property LinkToPrevious As Boolean
+        Friend Index As WdHeaderFooterIndex
+        Public ReadOnly Property LinkToPrevious As Boolean
         Public ReadOnly Property Range As Range
             Get
                 Return New Range(St, 0, St.Length)
             End Get
         End Property
-        Public ReadOnly Property Exists As Boolean
+        Friend ReadOnly Property Exists As Boolean
             Get
                 Return St.Length > 1
             End Get
@@ -749,11 +583,6 @@ Namespace Microsoft.Office.Interop.Word
                 Return New HeadersFooters(Doc, True)
             End Get
         End Property
-        Public ReadOnly Property Range As Range
-            Get
-                Return Doc.Content
-            End Get
-        End Property
     End Class
 
     ' One section: the stand-in keeps a single page setup for the whole document.
@@ -775,15 +604,10 @@ Namespace Microsoft.Office.Interop.Word
                 Return CType(R.St.ParaOf(R.S).ListType, WdListType)
             End Get
         End Property
-        Public Property ListLevelNumber As Integer
+        Public ReadOnly Property ListLevelNumber As Integer
             Get
                 Return R.St.ParaOf(R.S).ListLevel
             End Get
-            Set(value As Integer)
-                For Each p In R.St.ParasIn(R.S, R.E)
-                    p.ListLevel = value
-                Next
-            End Set
         End Property
         ' The marker as shown: the bullet, or the number in the level's format.
         Public ReadOnly Property ListString As String
@@ -794,7 +618,7 @@ Namespace Microsoft.Office.Interop.Word
                 Return pf.ListText.Replace("%" & pf.ListLevel, Lists.Number(ListValue, pf.ListNumFmt))
             End Get
         End Property
-        Public ReadOnly Property ListValue As Integer
+        Private ReadOnly Property ListValue As Integer
             Get
                 Dim pf = R.St.ParaOf(R.S)
                 Dim n = 0
@@ -810,18 +634,6 @@ Namespace Microsoft.Office.Interop.Word
         Public Sub RemoveNumbers(Optional NumberType As Object = Nothing)
             For Each p In R.St.ParasIn(R.S, R.E)
                 p.ListType = 0
-            Next
-        End Sub
-        Public Sub ApplyBulletDefault(Optional DefaultListBehavior As Object = Nothing)
-            Apply(WdListType.wdListBullet, ChrW(&H2022))
-        End Sub
-        Public Sub ApplyNumberDefault(Optional DefaultListBehavior As Object = Nothing)
-            Apply(WdListType.wdListSimpleNumbering, "%1.")
-        End Sub
-        Private Sub Apply(t As WdListType, text As String)
-            Dim id = R.St.Pf.Where(Function(p) p IsNot Nothing).Select(Function(p) p.ListId).DefaultIfEmpty(0).Max() + 1
-            For Each p In R.St.ParasIn(R.S, R.E)
-                p.ListType = t : p.ListText = text : p.ListId = id : p.ListNumFmt = "decimal"
             Next
         End Sub
     End Class
@@ -842,7 +654,7 @@ Namespace Microsoft.Office.Interop.Word
         Public ReadOnly Property Range As Range
             Get
                 Dim l = ListParagraphs
-                Return New Range(St, l.First.R.S, l.Last.R.E)
+                Return New Range(St, l.Items.First().R.S, l.Items.Last().R.E)
             End Get
         End Property
         Public ReadOnly Property SingleListTemplate As Boolean
@@ -850,12 +662,6 @@ Namespace Microsoft.Office.Interop.Word
                 Return True
             End Get
         End Property
-        Public Function CountNumberedItems(Optional NumberType As Object = Nothing, Optional Level As Object = Nothing) As Integer
-            Return ListParagraphs.Count
-        End Function
-        Public Sub RemoveNumbers(Optional NumberType As Object = Nothing)
-            Range.ListFormat.RemoveNumbers()
-        End Sub
     End Class
 
     Public Class Lists
@@ -894,10 +700,8 @@ Namespace Microsoft.Office.Interop.Word
         Friend PF As New ParaFmt
         Friend CF As New CharFmt
         Public Property NameLocal As String
-        Public Property Type As WdStyleType = WdStyleType.wdStyleTypeParagraph
-        Public Property BaseStyle As Object = ""
-        Public Property NextParagraphStyle As Object
-        Public Property Description As String = ""
+        Friend Type As WdStyleType = WdStyleType.wdStyleTypeParagraph
+        Friend BaseStyle As String = ""
         Public ReadOnly Property ParagraphFormat As ParagraphFormat
             Get
                 Return New ParagraphFormat(Function() New List(Of ParaFmt) From {PF})
@@ -918,9 +722,6 @@ Namespace Microsoft.Office.Interop.Word
                 Return Styles.BuiltInNames.Values.Contains(NameLocal)
             End Get
         End Property
-        Public Sub Delete()
-            Doc.StyleList.Remove(Me)
-        End Sub
     End Class
 
     Public Class Styles
@@ -928,11 +729,6 @@ Namespace Microsoft.Office.Interop.Word
         Friend Doc As Document
         Friend Shared ReadOnly BuiltInNames As New Dictionary(Of Integer, String) From {{-1, "Normal"}, {-2, "Heading 1"}, {-3, "Heading 2"}, {-4, "Heading 3"}, {-5, "Heading 4"}, {-6, "Heading 5"},
             {-7, "Heading 6"}, {-8, "Heading 7"}, {-9, "Heading 8"}, {-10, "Heading 9"}, {-30, "Footnote Text"}, {-35, "Caption"}, {-44, "Endnote Text"}, {-63, "Title"}, {-180, "List Paragraph"}}
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Doc.StyleList.Count
-            End Get
-        End Property
         Default Public ReadOnly Property Item(Index As Object) As Style
             Get
                 Dim name As String
@@ -949,9 +745,8 @@ Namespace Microsoft.Office.Interop.Word
                 Return s
             End Get
         End Property
-        Public Function Add(Name As String, Optional Type As Object = Nothing) As Style
+        Private Function Add(Name As String) As Style
             Dim s As New Style With {.Doc = Doc, .NameLocal = Name}
-            If Type IsNot Nothing Then s.Type = CType(Type, WdStyleType)
             Doc.StyleList.Add(s)
             Return s
         End Function
@@ -966,17 +761,7 @@ Namespace Microsoft.Office.Interop.Word
         Friend Doc As Document
         Friend Scope_ As Range
         Friend St As Story
-        Public Property Author As String = ""
-        Public ReadOnly Property Scope As Range
-            Get
-                Return Scope_.Duplicate()
-            End Get
-        End Property
-        Public ReadOnly Property Range As Range
-            Get
-                Return New Range(St, 0, St.Length - 1)
-            End Get
-        End Property
+        Friend Author As String = ""
         Public Sub Delete()
             Doc.CommentList.Remove(Me)
         End Sub
@@ -990,11 +775,6 @@ Namespace Microsoft.Office.Interop.Word
                 Return Doc.CommentList.Count
             End Get
         End Property
-        Default Public ReadOnly Property Item(Index As Integer) As Comment
-            Get
-                Return Doc.CommentList(Index - 1)
-            End Get
-        End Property
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Doc.CommentList.ToList().GetEnumerator()
         End Function
@@ -1003,44 +783,24 @@ Namespace Microsoft.Office.Interop.Word
     ' A tracked change: inserted (Type 1) or deleted (Type 2) text still in the story.
     Public Class Revision
         Friend R As Range
-        Public Property Type As Integer
-        Public Property Author As String = ""
-        Public ReadOnly Property Range As Range
-            Get
-                Return R.Duplicate()
-            End Get
-        End Property
+        Friend Type As Integer
+        Friend Author As String = ""
     End Class
 
     Public Class Revisions
-        Implements IEnumerable
         Friend Doc As Document
         Public ReadOnly Property Count As Integer
             Get
                 Return Doc.RevisionList.Count
             End Get
         End Property
-        Default Public ReadOnly Property Item(Index As Integer) As Revision
-            Get
-                Return Doc.RevisionList(Index - 1)
-            End Get
-        End Property
+        ' Deleted text goes; inserted text stays as plain text.
         Public Sub AcceptAll()
-            Settle(2)
-        End Sub
-        Public Sub RejectAll()
-            Settle(1)
-        End Sub
-        ' Removes the text of the revisions of type drop; the others become plain text.
-        Private Sub Settle(drop As Integer)
-            For Each r In Doc.RevisionList.Where(Function(x) x.Type = drop).ToList()
+            For Each r In Doc.RevisionList.Where(Function(x) x.Type = 2).ToList()
                 r.R.Delete()
             Next
             Doc.RevisionList.Clear()
         End Sub
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Doc.RevisionList.ToList().GetEnumerator()
-        End Function
     End Class
 
     Public Class DocumentProperty
@@ -1049,7 +809,6 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class DocumentProperties
-        Implements IEnumerable
         Friend ReadOnly List As New List(Of DocumentProperty)
         Default Public ReadOnly Property Item(Index As Object) As DocumentProperty
             Get
@@ -1059,14 +818,6 @@ Namespace Microsoft.Office.Interop.Word
                 Return p
             End Get
         End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return List.Count
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return List.ToList().GetEnumerator()
-        End Function
     End Class
 #End Region
 End Namespace

@@ -12,23 +12,17 @@ Namespace Microsoft.Office.Interop.Word
             st.Track(Me)
         End Sub
 
-        Public Property Start As Integer
+        Public ReadOnly Property Start As Integer
             Get
                 Return S
             End Get
-            Set(value As Integer)
-                SetRange(value, Math.Max(value, E))
-            End Set
         End Property
-        Public Property [End] As Integer
+        Public ReadOnly Property [End] As Integer
             Get
                 Return E
             End Get
-            Set(value As Integer)
-                SetRange(Math.Min(S, value), value)
-            End Set
         End Property
-        Public Sub SetRange(Start As Integer, [End] As Integer)
+        Friend Sub SetRange(Start As Integer, [End] As Integer)
             Dim n = St.Length
             S = Math.Max(0, Math.Min(Start, n)) : E = Math.Max(0, Math.Min([End], n))
             If E < S Then Dim t = S : S = E : E = t
@@ -37,21 +31,6 @@ Namespace Microsoft.Office.Interop.Word
         Public ReadOnly Property Document As Document
             Get
                 Return St.Doc
-            End Get
-        End Property
-        Public ReadOnly Property Application As Application
-            Get
-                Return St.Doc.App
-            End Get
-        End Property
-        Public ReadOnly Property StoryType As WdStoryType
-            Get
-                Return St.Type
-            End Get
-        End Property
-        Public ReadOnly Property StoryLength As Integer
-            Get
-                Return St.Length
             End Get
         End Property
 
@@ -76,11 +55,6 @@ Namespace Microsoft.Office.Interop.Word
         Public Function Duplicate() As Range
             Return New Range(St, S, E)
         End Function
-        Public ReadOnly Property FormattedText As Range
-            Get
-                Return Duplicate()
-            End Get
-        End Property
 
         Public Sub [Select]()
             Dim sel = St.Doc.Sel
@@ -110,9 +84,6 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
         Public Sub InsertParagraphAfter()
             InsertAfter(vbCr)
-        End Sub
-        Public Sub InsertParagraphBefore()
-            InsertBefore(vbCr)
         End Sub
 
         Public ReadOnly Property Font As Font
@@ -150,7 +121,7 @@ Namespace Microsoft.Office.Interop.Word
                 Return New ParagraphFormat(Function() St.ParasIn(S, E))
             End Get
         End Property
-        Public Property Style As Object
+        Friend Property Style As Object
             Get
                 Return St.Doc.Styles(St.ParaOf(S).Style)
             End Get
@@ -172,11 +143,6 @@ Namespace Microsoft.Office.Interop.Word
                 Return New Characters With {.R = Me}
             End Get
         End Property
-        Public ReadOnly Property Words As Words
-            Get
-                Return New Words With {.R = Me}
-            End Get
-        End Property
         Public ReadOnly Property Paragraphs As Paragraphs
             Get
                 Return New Paragraphs(St, S, E)
@@ -192,72 +158,22 @@ Namespace Microsoft.Office.Interop.Word
                 Return New Tables(St, S, E)
             End Get
         End Property
-        Public ReadOnly Property InlineShapes As InlineShapes
-            Get
-                Return New InlineShapes(St, S, E)
-            End Get
-        End Property
-        Public ReadOnly Property Fields As Fields
-            Get
-                Return New Fields(St, S, E)
-            End Get
-        End Property
-        Public ReadOnly Property Hyperlinks As Hyperlinks
-            Get
-                Return New Hyperlinks(St, S, E)
-            End Get
-        End Property
         Public ReadOnly Property Revisions As Revisions
             Get
                 Return St.Doc.Revisions
             End Get
         End Property
-        Public ReadOnly Property OMaths As OMaths
-            Get
-                Return New OMaths(St, S, E)
-            End Get
-        End Property
-        Public ReadOnly Property Footnotes As Footnotes
-            Get
-                Return New Footnotes(St.Doc, False, Me)
-            End Get
-        End Property
-        Public ReadOnly Property Endnotes As Footnotes
-            Get
-                Return New Footnotes(St.Doc, True, Me)
-            End Get
-        End Property
-        Public ReadOnly Property Bookmarks As Bookmarks
-            Get
-                Return New Bookmarks(St.Doc, Me)
-            End Get
-        End Property
 
         Default Public ReadOnly Property Information(Type As WdInformation) As Object
             Get
-                Select Case Type
-                    Case WdInformation.wdHorizontalPositionRelativeToTextBoundary
-                        Return Layout.XOf(St, S)
-                    Case WdInformation.wdWithInTable
-                        Return Tables.Count > 0
-                    Case Else
-                        Return Layout.LineNumber(St, S)
-                End Select
+                Return Layout.XOf(St, S)
             End Get
         End Property
 
         Public Function ComputeStatistics(Statistic As WdStatistic) As Integer
             Dim t = Text
-            Select Case Statistic
-                Case WdStatistic.wdStatisticWords
-                    Return t.Split({" "c, vbCr, vbTab, ChrW(11), ChrW(12), ChrW(7), ChrW(160)}, StringSplitOptions.RemoveEmptyEntries).Count(Function(w) w.Any(Function(c) Char.IsLetterOrDigit(c)))
-                Case WdStatistic.wdStatisticParagraphs
-                    Return t.Split({vbCr(0), ChrW(7)}).Count(Function(p) p.Trim().Length > 0)
-                Case WdStatistic.wdStatisticCharacters
-                    Return t.Count(Function(c) Not Char.IsWhiteSpace(c) AndAlso Not Story.IsMark(c))
-                Case Else
-                    Return Layout.LineNumber(St, E) - Layout.LineNumber(St, S) + 1
-            End Select
+            If Statistic = WdStatistic.wdStatisticParagraphs Then Return t.Split({ChrW(13), ChrW(7)}).Count(Function(p) p.Trim().Length > 0)
+            Return t.Split({" "c, ChrW(13), vbTab(0), ChrW(11), ChrW(12), ChrW(7), ChrW(160)}, StringSplitOptions.RemoveEmptyEntries).Count(Function(w) w.Any(Function(c) Char.IsLetterOrDigit(c)))
         End Function
 
         ' Position after moving count units from p (Count negative: backward).
@@ -274,8 +190,7 @@ Namespace Microsoft.Office.Interop.Word
                     If p >= n Then Exit For
                     Select Case unit
                         Case WdUnits.wdParagraph : p = St.ParaEnd(p)
-                        Case WdUnits.wdLine : p = Layout.NextLine(St, p)
-                        Case Else : p = Words.NextStart(St, p)
+                        Case Else : p = Layout.NextLine(St, p)
                     End Select
                 Else
                     If p <= 0 Then Exit For
@@ -283,8 +198,7 @@ Namespace Microsoft.Office.Interop.Word
                         Case WdUnits.wdParagraph
                             Dim q = St.ParaStart(p)
                             p = If(q < p, q, St.ParaStart(p - 1))
-                        Case WdUnits.wdLine : p = Layout.PrevLine(St, p)
-                        Case Else : p = Words.PrevStart(St, p)
+                        Case Else : p = Layout.PrevLine(St, p)
                     End Select
                 End If
             Next
@@ -312,18 +226,6 @@ Namespace Microsoft.Office.Interop.Word
             Dim p = UnitPos(S, Unit, Count)
             S = p : E = p
             Return Count
-        End Function
-        Public Function Expand(Optional Unit As WdUnits = WdUnits.wdWord) As Integer
-            Dim n = E - S
-            Select Case Unit
-                Case WdUnits.wdParagraph : SetRange(St.ParaStart(S), St.ParaEnd(Math.Max(S, E - 1)))
-                Case WdUnits.wdStory : SetRange(0, St.Length)
-                Case WdUnits.wdCharacter : If S = E Then E = Math.Min(S + 1, St.Length)
-                Case Else
-                    Dim w = Words.Segments(St, St.ParaStart(S), St.ParaEnd(S)).FirstOrDefault(Function(x) x.Item2 > S)
-                    If w IsNot Nothing Then SetRange(Math.Min(S, w.Item1), Math.Max(E, w.Item2))
-            End Select
-            Return E - S - n
         End Function
 
         Public Function MoveStartWhile(Cset As Object, Optional Count As Object = WdConstants.wdForward) As Integer
@@ -389,9 +291,6 @@ Namespace Microsoft.Office.Interop.Word
             Dim t = Text.Replace(vbCr, vbCrLf).Replace(ChrW(11), vbLf)
             Windows.Forms.Clipboard.SetText(If(t = "", " ", t))
         End Sub
-        Public Function InRange(Range As Range) As Boolean
-            Return Range.St Is St AndAlso S >= Range.S AndAlso E <= Range.E
-        End Function
     End Class
 
     Public Class Selection
@@ -408,11 +307,6 @@ Namespace Microsoft.Office.Interop.Word
         Public ReadOnly Property Range As Range
             Get
                 Return New Range(St, S, E)
-            End Get
-        End Property
-        Public ReadOnly Property Type As Integer
-            Get
-                Return If(S = E, 1, 2)
             End Get
         End Property
         Private Sub Home(p As Integer)
@@ -445,14 +339,6 @@ Namespace Microsoft.Office.Interop.Word
             S = p : E = p
             Return Count
         End Function
-        Public Function MoveDown(Optional Unit As WdUnits = WdUnits.wdLine, Optional Count As Integer = 1, Optional Extend As Object = Nothing) As Integer
-            Dim p = S
-            For k = 1 To Count
-                p = Layout.NextLine(St, p)
-            Next
-            S = Math.Min(p, St.Length - 1) : E = S
-            Return Count
-        End Function
         Public Sub TypeText(Text As String)
             Dim n = If(Text, "").Length
             S = St.Edit(S, E, Text) + n : E = S
@@ -469,10 +355,6 @@ Namespace Microsoft.Office.Interop.Word
                     fi.SetValue(p, fi.GetValue(d))
                 Next
             Next
-        End Sub
-        Public Sub TypeBackspace()
-            If S = E AndAlso S > 0 Then S -= 1
-            Delete()
         End Sub
     End Class
 
@@ -590,17 +472,6 @@ Namespace Microsoft.Office.Interop.Word
                 SetV("Hidden", value)
             End Set
         End Property
-        Public Property Color As WdColor
-            Get
-                Return CType(G("Color"), WdColor)
-            End Get
-            Set(value As WdColor)
-                SetV("Color", value)
-            End Set
-        End Property
-        Public Sub Reset()
-            If R IsNot Nothing Then R.St.ChangeFmt(R.S, R.E, Sub(f) f.ResetTo(New CharFmt With {.LanguageID = f.LanguageID, .Link = f.Link}))
-        End Sub
     End Class
 
     Public Class ParagraphFormat
@@ -668,18 +539,7 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class Characters
-        Implements IEnumerable
         Friend R As Range
-        Public ReadOnly Property Count As Integer
-            Get
-                Return R.E - R.S
-            End Get
-        End Property
-        Default Public ReadOnly Property Item(Index As Integer) As Range
-            Get
-                Return New Range(R.St, R.S + Index - 1, R.S + Index)
-            End Get
-        End Property
         Public ReadOnly Property First As Range
             Get
                 Return New Range(R.St, R.S, Math.Min(R.S + 1, R.St.Length))
@@ -690,67 +550,6 @@ Namespace Microsoft.Office.Interop.Word
                 Return If(R.E > R.S, New Range(R.St, R.E - 1, R.E), First)
             End Get
         End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Enumerable.Range(1, Count).Select(Function(i) Item(i)).ToList().GetEnumerator()
-        End Function
-    End Class
-
-    Public Class Words
-        Implements IEnumerable
-        Friend R As Range
-        ' Word's words: a run of letters and digits, or one other character, with the spaces after it.
-        Friend Shared Function Segments(st As Story, s As Integer, e As Integer) As List(Of Tuple(Of Integer, Integer))
-            Dim l As New List(Of Tuple(Of Integer, Integer))
-            Dim i = s
-            Dim isW = Function(c As Char) Char.IsLetterOrDigit(c) OrElse c = "'"c OrElse c = ChrW(&H2019)
-            While i < e
-                Dim j = i + 1
-                If isW(st.T(i)) Then
-                    While j < e AndAlso isW(st.T(j)) : j += 1 : End While
-                End If
-                If Not Story.IsMark(st.T(i)) Then
-                    While j < e AndAlso st.T(j) = " "c : j += 1 : End While
-                End If
-                l.Add(Tuple.Create(i, j)) : i = j
-            End While
-            Return l
-        End Function
-        Friend Shared Function NextStart(st As Story, p As Integer) As Integer
-            Dim w = Segments(st, st.ParaStart(p), st.ParaEnd(p)).FirstOrDefault(Function(x) x.Item2 > p)
-            Return If(w Is Nothing, st.ParaEnd(p), w.Item2)
-        End Function
-        Friend Shared Function PrevStart(st As Story, p As Integer) As Integer
-            Dim w = Segments(st, st.ParaStart(p - 1), p).LastOrDefault(Function(x) x.Item1 < p)
-            Return If(w Is Nothing, 0, w.Item1)
-        End Function
-        Private ReadOnly Property All As List(Of Range)
-            Get
-                Return Segments(R.St, R.S, R.E).Select(Function(x) New Range(R.St, x.Item1, x.Item2)).ToList()
-            End Get
-        End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Segments(R.St, R.S, R.E).Count
-            End Get
-        End Property
-        Default Public ReadOnly Property Item(Index As Integer) As Range
-            Get
-                Return All(Index - 1)
-            End Get
-        End Property
-        Public ReadOnly Property First As Range
-            Get
-                Return All.First()
-            End Get
-        End Property
-        Public ReadOnly Property Last As Range
-            Get
-                Return All.Last()
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return All.GetEnumerator()
-        End Function
     End Class
 
     Public Class Paragraph
@@ -786,22 +585,6 @@ Namespace Microsoft.Office.Interop.Word
                 Format.Alignment = value
             End Set
         End Property
-        Public Property LeftIndent As Single
-            Get
-                Return Format.LeftIndent
-            End Get
-            Set(value As Single)
-                Format.LeftIndent = value
-            End Set
-        End Property
-        Public Property RightIndent As Single
-            Get
-                Return Format.RightIndent
-            End Get
-            Set(value As Single)
-                Format.RightIndent = value
-            End Set
-        End Property
         Public Property FirstLineIndent As Single
             Get
                 Return Format.FirstLineIndent
@@ -818,30 +601,12 @@ Namespace Microsoft.Office.Interop.Word
                 Format.SpaceBefore = value
             End Set
         End Property
-        Public Property SpaceAfter As Single
-            Get
-                Return Format.SpaceAfter
-            End Get
-            Set(value As Single)
-                Format.SpaceAfter = value
-            End Set
-        End Property
         Public ReadOnly Property OutlineLevel As WdOutlineLevel
             Get
                 Dim m = Text.RegularExpressions.Regex.Match(Fmt.Style, "^[Hh]eading ?(\d)$")
                 Return CType(If(m.Success, CInt(m.Groups(1).Value), 10), WdOutlineLevel)
             End Get
         End Property
-        Public Function [Next](Optional Count As Integer = 1) As Paragraph
-            Dim p = R.UnitPos(R.S, WdUnits.wdParagraph, Count)
-            If p >= R.St.Length Then Return Nothing
-            Return New Paragraph With {.R = New Range(R.St, p, R.St.ParaEnd(p))}
-        End Function
-        Public Function Previous(Optional Count As Integer = 1) As Paragraph
-            If R.S = 0 Then Return Nothing
-            Dim p = R.UnitPos(R.S, WdUnits.wdParagraph, -Count)
-            Return New Paragraph With {.R = New Range(R.St, p, R.St.ParaEnd(p))}
-        End Function
     End Class
 
     Public Class Paragraphs
@@ -881,28 +646,12 @@ Namespace Microsoft.Office.Interop.Word
                 Return Make(Bounds()(Index - 1))
             End Get
         End Property
-        Public ReadOnly Property First As Paragraph
-            Get
-                Return Item(1)
-            End Get
-        End Property
-        Public ReadOnly Property Last As Paragraph
-            Get
-                Return Make(Bounds().Last())
-            End Get
-        End Property
-        Public Property LeftIndent As Single
-            Get
-                Return First.LeftIndent
-            End Get
+        Public WriteOnly Property LeftIndent As Single
             Set(value As Single)
-                Format.LeftIndent = value
+                For Each p In St.ParasIn(S, E)
+                    p.LeftIndent = value
+                Next
             End Set
-        End Property
-        Public ReadOnly Property Format As ParagraphFormat
-            Get
-                Return New ParagraphFormat(Function() St.ParasIn(S, E))
-            End Get
         End Property
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Bounds().Select(AddressOf Make).ToList().GetEnumerator()
@@ -916,7 +665,7 @@ Namespace Microsoft.Office.Interop.Word
         Private Function Lines(st As Story, p As Integer, ByRef xs As Dictionary(Of Integer, Single)) As List(Of Integer)
             Dim a = st.ParaStart(p), b = st.ParaEnd(p)
             Dim pf = st.Pf(b - 1)
-            Dim ps = st.Doc.PageSetupOf()
+            Dim ps = st.Doc.Setup
             Dim width = ps.PageWidth - ps.LeftMargin - ps.RightMargin - pf.RightIndent
             Dim starts As New List(Of Integer) From {a}
             xs = New Dictionary(Of Integer, Single)

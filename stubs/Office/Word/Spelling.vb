@@ -7,7 +7,7 @@ Namespace Microsoft.Office.Interop.Word
         Private ReadOnly Loaded As New Dictionary(Of String, WordList)
         Private ReadOnly DicDirs As String() = {"/usr/share/hunspell", "/usr/share/myspell/dicts", "/usr/share/myspell"}
 
-        ' The dictionary for the active document's language, else English, else any there is.
+        ' The dictionary for the active document's language (Nothing: that language is not proofed).
         Private Function Dic(app As Application) As WordList
             Dim lcid = If(app.Active Is Nothing, 1033, app.Active.Main.F(0).LanguageID)
             Dim name = "en_US"
@@ -20,21 +20,24 @@ Namespace Microsoft.Office.Interop.Word
                 If Loaded.TryGetValue(name, w) Then Return w
                 Dim files = DicDirs.Where(AddressOf IO.Directory.Exists).SelectMany(Function(d) IO.Directory.GetFiles(d, "*.dic")).ToList()
                 Dim pick = If(files.FirstOrDefault(Function(f) IO.Path.GetFileNameWithoutExtension(f) = name),
-                           If(files.FirstOrDefault(Function(f) IO.Path.GetFileName(f).StartsWith(name.Split("_"c)(0) & "_")),
-                           If(files.FirstOrDefault(Function(f) IO.Path.GetFileName(f).StartsWith("en_")), files.FirstOrDefault())))
+                              files.FirstOrDefault(Function(f) IO.Path.GetFileName(f).StartsWith(name.Split("_"c)(0) & "_")))
                 If pick IsNot Nothing AndAlso IO.File.Exists(IO.Path.ChangeExtension(pick, ".aff")) Then w = WordList.CreateFromFiles(pick)
                 Loaded(name) = w
                 Return w
             End SyncLock
         End Function
 
+        Private CustomKey As String
+        Private CustomWords As HashSet(Of String)
+        ' The words of the custom dictionaries, read again when one of the files changes.
         Private Function Custom(app As Application) As HashSet(Of String)
-            Dim h As New HashSet(Of String)
-            For Each d As Dictionary In app.CustomDictionaries
-                Dim f = IO.Path.Combine(d.Path, d.Name)
-                If IO.File.Exists(f) Then h.UnionWith(IO.File.ReadAllLines(f).Select(Function(l) l.Trim()))
-            Next
-            Return h
+            Dim files = app.CustomDictionaries.Items.Select(Function(d) IO.Path.Combine(d.Path, d.Name)).Where(AddressOf IO.File.Exists).ToList()
+            Dim key = String.Join("|", files.Select(Function(f) f & IO.File.GetLastWriteTimeUtc(f).Ticks))
+            If CustomWords Is Nothing OrElse key <> CustomKey Then
+                CustomWords = New HashSet(Of String)(files.SelectMany(Function(f) IO.File.ReadAllLines(f)).Select(Function(l) l.Trim()))
+                CustomKey = key
+            End If
+            Return CustomWords
         End Function
 
         Function Check(app As Application, word As String) As Boolean
@@ -72,13 +75,10 @@ Namespace Microsoft.Office.Interop.Word
             _active = New Dictionary With {.Path = dir, .Name = "CUSTOM.DIC"}
             Items.Add(_active)
         End Sub
-        Public Property ActiveCustomDictionary As Dictionary
+        Public ReadOnly Property ActiveCustomDictionary As Dictionary
             Get
                 Return _active
             End Get
-            Set(value As Dictionary)
-                _active = value
-            End Set
         End Property
         Public Function Add(FileName As String) As Dictionary
             Dim f = FileName.Replace("\", "/")
@@ -86,9 +86,6 @@ Namespace Microsoft.Office.Interop.Word
             Items.Add(d)
             Return d
         End Function
-        Public Sub ClearAll()
-            Items.Clear()
-        End Sub
     End Class
 
     Public Class SpellingSuggestion
@@ -101,11 +98,6 @@ Namespace Microsoft.Office.Interop.Word
             Set(value As List(Of SpellingSuggestion))
                 Items = value
             End Set
-        End Property
-        Public ReadOnly Property SpellingErrorType As Integer
-            Get
-                Return If(Count > 0, 1, 0)
-            End Get
         End Property
     End Class
 

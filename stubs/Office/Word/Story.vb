@@ -87,7 +87,7 @@ Namespace Microsoft.Office.Interop.Word
         End Function
 
         Shared Function IsMark(c As Char) As Boolean
-            Return c = vbCr OrElse c = ChrW(7)
+            Return c = ChrW(13) OrElse c = ChrW(7)
         End Function
 
         Sub Track(r As Range)
