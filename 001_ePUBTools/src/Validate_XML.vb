@@ -48,7 +48,9 @@ Module Validate_XML
 
             ' Loading the whole document makes the reader visit every node, so every schema check
             ' runs before the result is read.
-            Dim xDoc As XDocument = XDocument.Load(XmlReader.Create(FileName, myxmlSettings))
+            Using myReader As XmlReader = XmlReader.Create(FileName, myxmlSettings)
+                Dim xDoc As XDocument = XDocument.Load(myReader)
+            End Using
 
             ' An empty Message after a full load means no validation event fired.
             If Message.Length < 1 Then Message = "Valid"
@@ -93,7 +95,9 @@ Module Validate_XML
             'Create EventHandler to get validation messages (Show Messages Method)
             AddHandler myxmlSettings.ValidationEventHandler, New ValidationEventHandler(AddressOf ValidationEventHandler)
 
-            Dim xDoc As XDocument = XDocument.Load(XmlReader.Create(FileName, myxmlSettings))
+            Using myReader As XmlReader = XmlReader.Create(FileName, myxmlSettings)
+                Dim xDoc As XDocument = XDocument.Load(myReader)
+            End Using
 
             If Message.Length < 1 Then Message = "Valid"
 

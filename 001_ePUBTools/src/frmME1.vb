@@ -220,7 +220,7 @@ Public Class frmME1
     Private Sub btnDelRows_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelRows.Click
         If dgvRules.SelectedRows.Count > 0 Then
             For Each r As Object In dgvRules.SelectedRows
-                dgvRules.Rows.Remove(r)
+                r.DataBoundItem.Delete()
             Next
         Else
             TDialog.TDialog.Show(RM.GetString("NoSelectedRows"), RM.GetString("Information"), MessageBoxButtons.OK, MessageBoxIcon.Information)

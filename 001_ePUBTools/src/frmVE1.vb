@@ -469,7 +469,7 @@ Public Class frmVE1
         TempSRRules.Tables.Remove("Rules" & teverwijderentabel)
         ' Table numbers above the deleted one move down by one in Sumtable, in Tables(0) and in
         ' the "Rules" table names, so numbering has no gap for save_rulesets.
-        For i = 1 To Sumtable.GetLength(0) - 1
+        For i = 0 To Sumtable.GetLength(0) - 1
             tabnr = Sumtable(i, 0)
             If Sumtable(i, 0) > teverwijderentabel Then Sumtable(i, 0) = tabnr - 1
         Next
@@ -553,7 +553,7 @@ Public Class frmVE1
         Dim RM As New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmVE1).Assembly)
         If dgvRules.SelectedRows.Count > 0 Then
             For Each row In dgvRules.SelectedRows
-                dgvRules.Rows.Remove(row)
+                row.DataBoundItem.Delete()
             Next
         Else
             TDialog.Show(RM.GetString("NoSelectedRows"), RM.GetString("Information"), MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -627,7 +627,7 @@ Public Class frmVE1
             newrow.Item(5) = row.Cells(5).Value
             newrow.Item(6) = row.Cells(6).Value
             rulestable.Rows.Add(newrow)
-            dgvRules.Rows.Remove(row)
+            row.DataBoundItem.Delete()
         Next
         TDialog.Show(RM.GetString("SelectedRowsMoved"), RM.GetString("Information"), MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub

@@ -335,7 +335,6 @@ Module vervang
 
     Public Sub VervangingsMacro4()
 
-        SRRunning = True
 
         Dim VM4Old As String, old_View As Word.WdViewType, StartTabelVolgNr, _
             StartRijVolgNr, UBounde, i As Integer
@@ -358,6 +357,7 @@ Module vervang
         End If
 
         If Not Validate_XML.CheckTempFile(VM4Old) Then Exit Sub
+        SRRunning = True
 
         LogAppEvent("Checking existence of XML SR file", True)
         If System.IO.File.Exists(ConfigOpt.GetString("locVervang")) Then
