@@ -398,7 +398,7 @@ Module analysis
             ' This is a wildcard search for runs of two or more tabs. The separator inside {n,}
             ' follows the locale's list separator, so it is read from Word rather than hard-coded
             ' as a comma.
-            .Text = "^t{2" & wordapp.International(WdInternationalIndex.wdListSeparator) & "}"
+            .Text = "^t{2" & wordapp(WdInternationalIndex.wdListSeparator) & "}"
             .Forward = True
             .Wrap = WdFindWrap.wdFindContinue
             .MatchWildcards = True
