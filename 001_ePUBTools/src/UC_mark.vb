@@ -94,6 +94,10 @@ Public Class UC_mark
 
     End Sub
 
+    Private Sub tbMarkTag_TextChanged(sender As System.Object, e As System.EventArgs) Handles tbMarkTag.TextChanged
+        If Preload Then SettingsDialog.MarkTag = tbMarkTag.Text
+    End Sub
+
     Private Sub btnRemove_Click(sender As System.Object, e As System.EventArgs) Handles btnRemove.Click
         Dim selectedavail As DataRowView = TryCast(lbMarkFiles.SelectedItem, DataRowView)
         If selectedavail Is Nothing Then Exit Sub
