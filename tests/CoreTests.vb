@@ -35,4 +35,23 @@ Public Class CoreTests
         Assert.True(ConfigOpt.GetBool("Flag"))
         ConfigOpt.Initialize(Helper.cfgFileName)
     End Sub
+
+    ' Under Mono a modal window ended by Dispose or Hide leaves the forms below it disabled.
+    <Fact>
+    Public Sub A_prompt_answered_and_Settings_Exit_give_back_the_window_below()
+        Using below As New Form
+            below.Show()
+            AddInFixture.CloseAll()
+            AddInFixture.OpenDocument("H2O.", Sub(d) d.Range(1, 2).Font.Subscript = True)
+            Using New DialogDriver("Yes", "btnCSS_ja", "No", "OK")
+                AddInFixture.Ribbon.btnCheckScript.PerformClick()
+            End Using
+            Assert.True(below.Enabled)
+            Using New DialogDriver("btnExit")
+                AddInFixture.Ribbon.btnHTMLSettings.PerformClick()
+            End Using
+            Assert.True(below.Enabled)
+            AddInFixture.CloseAll()
+        End Using
+    End Sub
 End Class

@@ -67,12 +67,14 @@ Module forms
         ConfigOpt.SetInteger("CD2x", myfrmCD2.Location.X)
         ConfigOpt.SetInteger("CD2y", myfrmCD2.Location.Y)
         ConfigOpt.Store()
+        myfrmCD2.Close()
         myfrmCD2.Dispose()
     End Sub
 
     Public Sub hideCD2()
         ' Hiding ends the modal loop but keeps the instance alive for a later close method, where
         ' one exists. Only the close method disposes it.
+        myfrmCD2.Close()
         myfrmCD2.Hide()
     End Sub
 
@@ -125,10 +127,12 @@ Module forms
         ConfigOpt.SetInteger("CA2x", myfrmCA2.Location.X)
         ConfigOpt.SetInteger("CA2y", myfrmCA2.Location.Y)
         ConfigOpt.Store()
+        myfrmCA2.Close()
         myfrmCA2.Dispose()
     End Sub
 
     Public Sub hideCA2()
+        myfrmCA2.Close()
         myfrmCA2.Hide()
     End Sub
 
@@ -167,6 +171,7 @@ Module forms
     ''' No position is saved for this form, nor for ME1, CE1, PB1, US1 or the settings dialog.
     ''' </summary>
     Public Sub closeVE1()
+        myfrmVE1.Close()
         myfrmVE1.Dispose()
     End Sub
 
@@ -178,6 +183,7 @@ Module forms
     End Sub
 
     Public Sub closeME1()
+        myfrmME1.Close()
         myfrmME1.Dispose()
     End Sub
 
@@ -203,10 +209,12 @@ Module forms
         ConfigOpt.SetInteger("VM4x", myfrmVM4.Location.X)
         ConfigOpt.SetInteger("VM4y", myfrmVM4.Location.Y)
         ConfigOpt.Store()
+        myfrmVM4.Close()
         myfrmVM4.Dispose()
     End Sub
 
     Public Sub hideVM4()
+        myfrmVM4.Close()
         myfrmVM4.Hide()
     End Sub
 
@@ -238,6 +246,7 @@ Module forms
     End Sub
 
     Public Sub closeCE1()
+        myfrmCE1.Close()
         myfrmCE1.Dispose()
     End Sub
 
@@ -312,10 +321,12 @@ Module forms
         ConfigOpt.SetInteger("CSCx", myfrmCSC.Location.X)
         ConfigOpt.SetInteger("CSCy", myfrmCSC.Location.Y)
         ConfigOpt.Store()
+        myfrmCSC.Close()
         myfrmCSC.Dispose()
     End Sub
 
     Public Sub hideCSC()
+        myfrmCSC.Close()
         myfrmCSC.Hide()
     End Sub
 
@@ -358,10 +369,12 @@ Module forms
         ConfigOpt.SetInteger("CSSx", myfrmCSS.Location.X)
         ConfigOpt.SetInteger("CSSy", myfrmCSS.Location.Y)
         ConfigOpt.Store()
+        myfrmCSS.Close()
         myfrmCSS.Dispose()
     End Sub
 
     Public Sub hideCSS()
+        myfrmCSS.Close()
         myfrmCSS.Hide()
     End Sub
 
@@ -377,6 +390,7 @@ Module forms
     End Sub
 
     Public Sub closeSettingsdialog()
+        mySettingsDialog.Close()
         mySettingsDialog.Dispose()
     End Sub
 
@@ -394,6 +408,7 @@ Module forms
         ConfigOpt.SetInteger("LT1x", myfrmLT1.Location.X)
         ConfigOpt.SetInteger("LT1y", myfrmLT1.Location.Y)
         ConfigOpt.Store()
+        myfrmLT1.Close()
         myfrmLT1.Dispose()
     End Sub
 
@@ -449,6 +464,7 @@ Module forms
         ConfigOpt.SetInteger("ACDx", myfrmACD.Location.X)
         ConfigOpt.SetInteger("ACDy", myfrmACD.Location.Y)
         ConfigOpt.Store()
+        myfrmACD.Close()
         myfrmACD.Dispose()
     End Sub
 

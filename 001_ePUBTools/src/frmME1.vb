@@ -201,6 +201,7 @@ Public Class frmME1
             Catch ex As Exception
                 Logging.LogAppEvent("Error copying mark file. Message: " & ex.Message)
                 TDialog.TDialog.Show(RM.GetString("CopyError") & ex.Message, RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Me.Close()
                 Me.Dispose()
             End Try
         End If
@@ -214,6 +215,7 @@ Public Class frmME1
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
         ' Closing here writes nothing. The copy made at load stays in xmlMarkFile.
+        Me.Close()
         Me.Dispose()
     End Sub
 

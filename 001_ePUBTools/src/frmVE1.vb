@@ -541,6 +541,7 @@ Public Class frmVE1
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click
+        Me.Close()
         Me.Dispose()
 
     End Sub
