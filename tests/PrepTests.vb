@@ -146,12 +146,25 @@ Public Class PrepTests
                                                                 d.Range(9, 10).Font.Superscript = True
                                                                 d.Range(13, 14).Font.Superscript = True
                                                             End Sub)
-        Using New DialogDriver("Yes", "btnCSS_ja", "Yes", "btnCSS_nee", "btnRemSel", "btnCSS_end", "OK")
+        Using New DialogDriver("Yes", "btnCSS_ja", "Yes", "btnCSS_nee", "btnRemSel", "OK")
             AddInFixture.Ribbon.btnCheckScript.PerformClick()
         End Using
         Assert.Equal("H2O, E=mc2, x." & vbCr, doc.Content.Text)
         Assert.Equal(0, doc.Range(1, 2).Font.Subscript)
         Assert.Equal(-1, doc.Range(9, 10).Font.Superscript)
+    End Sub
+
+    <Fact>
+    Public Sub SmallCaps_goes_on_past_a_word_answered_No_and_skips_an_ignored_word()
+        File.Delete(Helper.SmallCapsFile)
+        AddInFixture.OpenDocument("The NASA team met UNESCO staff today." & vbCr & "Later NASA spoke again to the press.")
+        Using d As New DialogDriver("No", "Yes", "btnCSC_Ignore", "btnCSC_nee", "OK")
+            AddInFixture.Ribbon.btnSmallCaps.PerformClick()
+            Assert.Equal(5, d.Seen.Count)
+            Assert.Contains(": NASA?", d.Seen(2))
+            Assert.Contains(": UNESCO?", d.Seen(3))
+            Assert.Contains("The procedure has ended.", d.Seen(4))
+        End Using
     End Sub
 
     <Fact>

@@ -59,7 +59,6 @@ Namespace Microsoft.Office.Interop.Word
         Public Sub [Select]()
             Dim sel = St.Doc.Sel
             sel.St = St : sel.SetRange(S, E) : St.Track(sel)
-            St.Doc.App.SelFind.ResetChain()
         End Sub
 
         Public Sub Collapse(Optional Direction As WdCollapseDirection = WdCollapseDirection.wdCollapseStart)
