@@ -172,4 +172,17 @@ Public Class HtmlTests
         HtmlUtility.fix_formatting()
         Assert.Equal("<p>[dordaraitalic]one[/dordaraitalic]</p>" & vbCrLf & "<p>[dordaraitalic]two[/dordaraitalic] three</p>", htmlclean.htmldocument)
     End Sub
+
+    <Fact>
+    Public Sub Convert_to_HTML_keeps_a_footnote_with_a_superscript_reference()
+        AddInFixture.CloseAll()
+        Dim file = SaveDocx(P("Normal", "Said.", "<w:r><w:rPr><w:vertAlign w:val=""superscript""/></w:rPr><w:footnoteReference w:id=""1""/></w:r>", " Then."))
+        AddInFixture.App.Documents.Open(file)
+        Using New DialogDriver("OK")
+            AddInFixture.Ribbon.btnExport.PerformClick()
+        End Using
+        Dim html = IO.File.ReadAllText(Path.ChangeExtension(file, ".html"))
+        Assert.Contains("<a href=""#_edn1"" name=""_ednref1""", html)
+        Assert.Contains("[1]</a> A footnote.", html)
+    End Sub
 End Class

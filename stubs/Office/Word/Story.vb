@@ -184,6 +184,7 @@ Namespace Microsoft.Office.Interop.Word
             Next
             eds.RemoveAll(Function(x) x.S = x.E AndAlso x.Text.Length = 0)
             If eds.Count = 0 Then Return
+            Dim old = T, refs = Doc.NoteList.Where(Function(x) x.Ref.St Is Me AndAlso x.Alive()).Select(Function(x) Tuple.Create(x.Ref, x.Ref.S)).ToList()
             If eds.Count = 1 Then
                 Dim ed = eds(0)
                 T = T.Remove(ed.S, ed.E - ed.S).Insert(ed.S, ed.Text)
@@ -226,6 +227,17 @@ Namespace Microsoft.Office.Interop.Word
                     End If
                 Next
             End SyncLock
+            ' a note's reference stays on its one-character mark; in replaced text it goes to the same mark
+            ' of the new text (^& keeps it), else the note is gone
+            For Each nr In refs
+                Dim x = nr.Item2, i = eds.FindLastIndex(Function(ed) ed.S <= x), p = x + cum(i + 1)
+                If i >= 0 AndAlso x < eds(i).E Then
+                    Dim k = old.Substring(eds(i).S, x - eds(i).S).Count(Function(c) c = ChrW(2))
+                    Dim marks = Enumerable.Range(0, eds(i).Text.Length).Where(Function(m) eds(i).Text(m) = ChrW(2)).ToList()
+                    p = If(k < marks.Count, eds(i).S + cum(i) + marks(k), -1)
+                End If
+                If p >= 0 Then nr.Item1.S = p : nr.Item1.E = p + 1 Else nr.Item1.E = nr.Item1.S
+            Next
         End Sub
 
         ' Change the font of [s, e): each distinct font is copied once and changed by act.
