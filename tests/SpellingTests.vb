@@ -6,13 +6,19 @@ Public Class SpellingTests
     End Sub
 
     ' Opens the spelling checker on a document with known misspellings, with the engine given
-    ' (True = Word's), Debian's en_US as the Hunspell language and an empty default user dictionary.
-    Private Shared Function Check(wordEngine As Boolean) As frmCS1
+    ' (True = Word's), Debian's en_US as the Hunspell language, an empty default user dictionary
+    ' (newProfile: none yet) and no Word custom dictionary yet.
+    Private Shared Function Check(wordEngine As Boolean, Optional newProfile As Boolean = False) As frmCS1
         AddInFixture.CloseAll()
         For Each ext In {".aff", ".dic"}
             File.Copy("/usr/share/hunspell/en_US" & ext, Helper.LangDir & "en_US" & ext, True)
         Next
-        File.WriteAllText(Helper.UserDicDirH & "default.dic", "", Text.Encoding.Unicode)
+        If newProfile Then
+            File.Delete(Helper.UserDicDirH & "default.dic")
+        Else
+            File.WriteAllText(Helper.UserDicDirH & "default.dic", "", Text.Encoding.Unicode)
+        End If
+        File.Delete(AddInFixture.App.CustomDictionaries.ActiveCustomDictionary.FullName)
         ConfigOpt.Initialize(Helper.cfgFileName)
         ConfigOpt.SetBool("SpellingEngine", wordEngine)
         ConfigOpt.SetString("SpellingLang", "en_US")
@@ -55,6 +61,16 @@ Public Class SpellingTests
         Assert.Equal("teh 3", Listed(f))
         f.btnExit.PerformClick()
         Assert.Equal({"barkd"}, File.ReadAllLines(Helper.UserDicDirH & "default.dic"))
+        AddInFixture.CloseAll()
+    End Sub
+
+    <Fact>
+    Public Sub Spelling_on_a_new_profile_adds_to_Words_custom_dictionary_on_Exit()
+        Dim f = Check(True, True)
+        f.lstWoord.Items(0).Selected = True
+        f.btnAddToDic.PerformClick()
+        f.btnExit.PerformClick()
+        Assert.Equal({"barkd"}, File.ReadAllLines(AddInFixture.App.CustomDictionaries.ActiveCustomDictionary.FullName))
         AddInFixture.CloseAll()
     End Sub
 End Class

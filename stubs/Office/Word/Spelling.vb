@@ -72,11 +72,13 @@ Namespace Microsoft.Office.Interop.Word
         Public Sub New()
             Dim dir = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "Microsoft", "UProof")
             IO.Directory.CreateDirectory(dir)
-            _active = New Dictionary With {.Path = dir, .Name = "CUSTOM.DIC"}
+            _active = New Dictionary With {.Path = dir, .Name = "custom.dic"}
             Items.Add(_active)
         End Sub
+        ' Word creates the file when it is first used.
         Public ReadOnly Property ActiveCustomDictionary As Dictionary
             Get
+                If Not IO.File.Exists(_active.FullName) Then IO.File.WriteAllText(_active.FullName, "")
                 Return _active
             End Get
         End Property
