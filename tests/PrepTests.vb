@@ -126,6 +126,19 @@ Public Class PrepTests
         Assert.Equal(ChrW(&H201C) & "Hallo, zei hij." & ChrW(&H201D) & " Hij (lachte." & vbCr & "Einde." & vbCr, doc.Content.Text)
     End Sub
 
+    ' With ParaQuote (the default), "Tag paragraph" also tags the opening mark that follows, so it is not asked about.
+    <Fact>
+    Public Sub CheckDialogue_tag_paragraph_tags_the_next_opening_mark()
+        Dim doc = AddInFixture.OpenDocument(ChrW(&H201C) & "Hallo," & vbCr & ChrW(&H201C) & "zei hij." & ChrW(&H201D))
+        Dim finish As Action(Of Form) = Sub(f) DialogDriver.Press(f, If(TypeOf f Is frmCD2, "btnCD2_end", "OK"))
+        Using d As New DialogDriver("btnCD2_tag", finish, finish)
+            d.Modeless.Add("frmCD2a")
+            AddInFixture.Ribbon.btnDialog.PerformClick()
+            Assert.Equal(2, d.Seen.Count)
+        End Using
+        Assert.Equal(ChrW(&H201C) & "Hallo," & vbCr & ChrW(&H201C) & "zei hij." & ChrW(&H201D) & vbCr, doc.Content.Text)
+    End Sub
+
     <Fact>
     Public Sub SmallCaps_converts_small_caps_to_capitals_and_capitals_to_small_caps_and_keeps_added_words()
         Dim doc = AddInFixture.OpenDocument("Het BEGON bij Kleine Mensen en NASA." & vbCr & "Weer NASA.", Sub(d) d.Range(14, 27).Font.SmallCaps = True)
@@ -137,6 +150,19 @@ Public Class PrepTests
         Assert.Equal(-1, doc.Range(4, 9).Font.SmallCaps)
         Assert.Equal(-1, doc.Range(42, 46).Font.SmallCaps)
         Assert.Contains("NASA", File.ReadAllLines(Helper.SmallCapsFile))
+    End Sub
+
+    ' The list editor saves the list as UTF-16; a word added to it afterwards is read back as written.
+    <Fact>
+    Public Sub SmallCaps_adds_a_word_to_the_list_the_editor_saved()
+        File.WriteAllLines(Helper.SmallCapsFile, {"UNESCO"})
+        forms.showEL1(Helper.SmallCapsFile)
+        DialogDriver.Press(Application.OpenForms.OfType(Of frmEL1)().Single(), "btnExit")
+        AddInFixture.OpenDocument("De INTERPOL.")
+        Using New DialogDriver("No", "Yes", "btnCSC_file", "OK")
+            AddInFixture.Ribbon.btnSmallCaps.PerformClick()
+        End Using
+        Assert.Equal({"UNESCO", "INTERPOL"}, File.ReadAllLines(Helper.SmallCapsFile))
     End Sub
 
     <Fact>

@@ -267,11 +267,12 @@ uitstap2:
     Public Sub save_smallcaps_file(ByVal templist As HashSet(Of String))
         Dim fileName As String = Helper.SmallCapsFile
         If Not File.Exists(fileName) Then
-            ' File.Create returns an open stream. It is disposed at once so AppendText can open
-            ' the same file.
+            ' File.Create returns an open stream. It is disposed at once so the StreamWriter can
+            ' open the same file.
             File.Create(fileName).Dispose()
         End If
-        Dim sw As StreamWriter = File.AppendText(fileName)
+        ' UTF-16 with a byte order mark, as the list editor (frmEL1) writes the list.
+        Dim sw As New StreamWriter(fileName, True, System.Text.Encoding.Unicode)
         For i As Integer = 0 To templist.Count - 1
             sw.WriteLine(templist(i))
         Next
@@ -285,7 +286,7 @@ uitstap2:
         ' Splitting on both CR and LF with empty entries removed drops the line breaks and any
         ' blank lines. Duplicate lines stay; load_smallcaps_file skips them when reading.
         Dim cleanList() As String = List.Split((vbCr & vbNewLine).ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
-        File.WriteAllLines(fileName, cleanList)
+        File.WriteAllLines(fileName, cleanList, System.Text.Encoding.Unicode)
     End Sub
 
     Private Sub CSCUserInput(ByVal label As String, ByVal Stap As Integer)

@@ -179,7 +179,7 @@ RepeatChecks1:
                                 ' later scans in this run do not stop here. UnTagQuotes turns
                                 ' "<A>" back into a paragraph mark.
                                 CD2RangeStep1.InsertAfter("<A>")
-                                CD2RangeStep1.MoveEnd(Word.WdUnits.wdCharacter, 2)
+                                CD2RangeStep1.MoveEnd(Word.WdUnits.wdCharacter, 1)
                                 wordapp.Selection.MoveEnd(Word.WdUnits.wdCharacter, 1)
                                 ' With ParaQuote set, a start or end mark found after the tag is
                                 ' replaced by "<Q" plus its code plus ">". While tagged it no
