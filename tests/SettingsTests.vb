@@ -88,4 +88,29 @@ Public Class SettingsTests
             symbol.ControlSize = oldSize
         End Try
     End Sub
+
+    <Fact>
+    Public Sub General_pane_Dutch_labels_the_ribbon_in_Dutch_and_English_back_in_English()
+        ConfigOpt.Initialize(Helper.cfgFileName)
+        Dim oldLang As String = ConfigOpt.GetString("UILang")
+        Dim oldCulture = Threading.Thread.CurrentThread.CurrentUICulture
+        Try
+            RunSettings(Sub(dlg)
+                            dlg.lvOptions.Items(1).Selected = True
+                            CType(dlg.SettingPanel.Controls(0), UC_general).rbNl.Checked = True
+                        End Sub)
+            Assert.Equal("Zoeken en vervangen", AddInFixture.Ribbon.btnZoekVervang.Label)
+            RunSettings(Sub(dlg)
+                            dlg.lvOptions.Items(1).Selected = True
+                            CType(dlg.SettingPanel.Controls(0), UC_general).rbEn.Checked = True
+                        End Sub)
+            Assert.Equal("Search and Replace", AddInFixture.Ribbon.btnZoekVervang.Label)
+        Finally
+            ConfigOpt.Initialize(Helper.cfgFileName)
+            ConfigOpt.SetString("UILang", oldLang)
+            ConfigOpt.Store()
+            SettingsDialog.UILang = oldLang
+            Threading.Thread.CurrentThread.CurrentUICulture = oldCulture
+        End Try
+    End Sub
 End Class

@@ -104,6 +104,7 @@ Partial Public Class Ribbon1
         btnVerCheck.Label = rm.GetString("btnUpdate")
         btnOpenePUB.Label = rm.GetString("btnOpenePUB")
         btnMathML.Label = rm.GetString("btnMathML")
+        btnSymbol.Label = rm.GetString("btnSymbol")
 
         mnMark.Label = rm.GetString("btnMark")
         mnRulesets.Label = rm.GetString("mnRulesets")
