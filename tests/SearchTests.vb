@@ -260,4 +260,89 @@ Public Class SearchTests
         Assert.Equal("Valid", Validate_XML.ValidateMark(MarkFile("valid-mark.xml", "False|True|1|x")))
         Assert.NotEqual("Valid", Validate_XML.ValidateMark(rules))
     End Sub
+
+    ' Opens the rule editor from Settings > Search/Replace on the rule file, works it, then leaves the
+    ' settings unsaved (the pane's rule file type stays as the other tests chose it).
+    Private Shared Sub EditRules(file As String, work As Action(Of frmVE1))
+        Chosen(file)
+        Dim settings = Later(Sub(f)
+                                 DirectCast(f, SettingsDialog).lvOptions.Items(3).Selected = True
+                                 DialogDriver.FindAll(Of UC_search)(f).First().btnEditDoc.PerformClick()
+                                 DirectCast(f, SettingsDialog).cbSaveExit.Checked = False
+                                 DialogDriver.Press(f, "btnExit")
+                             End Sub)
+        ' A failure closes the editor, so that the settings still close and the test ends.
+        Dim failure As Exception = Nothing
+        Dim edit = Later(Sub(f)
+                             Try
+                                 work(DirectCast(f, frmVE1))
+                             Catch ex As Exception
+                                 failure = ex
+                                 f.Close()
+                             End Try
+                         End Sub)
+        Using New DialogDriver(settings, "OK", edit)
+            AddInFixture.Ribbon.btnHTMLSettings.PerformClick()
+        End Using
+        If failure IsNot Nothing Then Throw failure
+    End Sub
+
+    <Fact>
+    Public Sub Rule_editor_keeps_a_rule_typed_in_the_new_row()
+        Dim file = RuleFile("rules6.xml", {"2|Typos"}, {"0|1|0|0|teh|the|teh", "0|1|0|0|adn|and|adn"})
+        EditRules(file, Sub(editor)
+                            editor.lbRulesets.SelectedIndex = 0
+                            editor.btnRuleSetLoad.PerformClick()
+                            Dim grid = editor.dgvRules
+                            grid.CurrentCell = grid(4, 2)
+                            grid.BeginEdit(True)
+                            grid.EditingControl.Text = "foo"
+                            grid.CurrentCell = grid(5, grid.CurrentCell.RowIndex)
+                            editor.btnSave.PerformClick()
+                        End Sub)
+        Assert.Equal("TabelVolgorde=2|Typos;Rules2=0|1|0|0|teh|the|teh,0|1|0|0|adn|and|adn,||||foo||", Dump(file))
+    End Sub
+
+    <Fact>
+    Public Sub Rule_editor_moves_the_last_rule_up()
+        Dim file = RuleFile("rules7.xml", {"2|Typos"}, {"0|1|0|0|teh|the|teh", "0|1|0|0|adn|and|adn"})
+        EditRules(file, Sub(editor)
+                            editor.lbRulesets.SelectedIndex = 0
+                            editor.btnRuleSetLoad.PerformClick()
+                            editor.dgvRules.CurrentCell = editor.dgvRules(0, 1)
+                            editor.btnRuleUp.PerformClick()
+                            editor.btnSave.PerformClick()
+                        End Sub)
+        Assert.Equal("TabelVolgorde=2|Typos;Rules2=0|1|0|0|adn|and|adn,0|1|0|0|teh|the|teh", Dump(file))
+    End Sub
+
+    ' The list and the saved order (the order Search and Replace runs the sets in) follow Down and Up.
+    <Fact>
+    Public Sub Rule_editor_moves_rule_sets_down_and_up_in_the_list_and_the_saved_order()
+        Dim file = RuleFile("rules8.xml", {"2|A", "3|B", "4|C"}, {"0|1|0|0|a|b|c"}, {"0|1|0|0|d|e|f"}, {"0|1|0|0|g|h|i"})
+        Dim shown = ""
+        EditRules(file, Sub(editor)
+                            editor.lbRulesets.SelectedIndex = 0
+                            editor.btnRuleSetDown.PerformClick()
+                            editor.lbRulesets.SelectedIndex = 2
+                            editor.btnRuleSetUp.PerformClick()
+                            shown = String.Join("|", editor.lbRulesets.Items.Cast(Of String))
+                            editor.btnSave.PerformClick()
+                        End Sub)
+        Assert.Equal("B|C|A", shown)
+        Assert.StartsWith("TabelVolgorde=3|B,4|C,2|A;", Dump(file))
+    End Sub
+
+    <Fact>
+    Public Sub RuleSet_menu_prompt_names_the_set_that_runs()
+        Dim file = RuleFile("rules9.xml", {"2|Typos", "3|Names", "4|Quotes"}, {"0|0|0|0|teh|the|teh"}, {"0|0|0|0|x|y|xy"}, {"0|1|0|0|--|-|dash"})
+        EditRules(file, Sub(editor) editor.btnSave.PerformClick())
+        Helper.FillDropDownRibbonRuleset()
+        AddInFixture.OpenDocument("A--B")
+        Using d As New DialogDriver("Yes", "No", "OK")
+            AddInFixture.Ribbon.mnRulesets.Items.First(Function(b) b.Label = "Quotes").PerformClick()
+            Assert.Contains(d.Seen, Function(s) s.Contains("Rule set 4, rule 1"))
+        End Using
+        AddInFixture.CloseAll()
+    End Sub
 End Class

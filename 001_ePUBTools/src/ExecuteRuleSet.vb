@@ -36,6 +36,7 @@ Module ExecuteRuleSet
 
                 vervang.TabelVolgorde()
                 vervang.LeesTabel(ruleset)
+                vervang.VM4TeVerwerkenTabel = ruleset
                 vervang.Verwerkopdrachten(1)
 
                 ' The view is restored after the user closes this dialog.

@@ -134,6 +134,9 @@ Public Class frmME1
 
     Private Sub RuleUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRuleUp.Click
         Dim rownum As Integer = dgvRules.CurrentCell.RowIndex
+        ' The current cell leaves the moving row first: under Mono a grid whose current row is
+        ' removed moves it onto the new row and starts a new rule there.
+        dgvRules.CurrentCell = dgvRules(0, Math.Max(rownum - 1, 0))
         ' Inserting at rownum - 1 pushes the original down one place before it is removed. At row
         ' 0 the target is -1, and nothing moves.
         DataTableMoveRow(TempMarkRules.Tables(ActiveTable), rownum, rownum - 1)
@@ -274,6 +277,11 @@ Public Class frmME1
                 dgvRules.Rows(rowno).Cells(3).Value = Search
             End If
         End If
+    End Sub
+
+    Private Sub dgvRules_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvRules.CellEndEdit
+        ' A rule typed in the new row goes into the table at once; Mono's grid would drop it again.
+        BindingContext(dgvRules.DataSource).EndCurrentEdit()
     End Sub
 #End Region
 

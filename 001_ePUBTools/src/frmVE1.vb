@@ -209,7 +209,7 @@ Public Class frmVE1
         If lbRulesets.SelectedIndex > 0 Then
             Dim index As Integer = lbRulesets.SelectedIndex - 1
             lbRulesets.Items.Insert(index, lbRulesets.SelectedItem)
-            lbRulesets.Items.RemoveAt(lbRulesets.SelectedIndex)
+            lbRulesets.Items.RemoveAt(index + 2)
             Swap(Sumtable, index, index + 1)
             DTMoveRow(TempSRRules.Tables(0), index + 1, index)
             lbRulesets.SelectedIndex = index
@@ -222,7 +222,7 @@ Public Class frmVE1
             lbRulesets.Items.Insert(index, lbRulesets.SelectedItem)
             lbRulesets.Items.RemoveAt(lbRulesets.SelectedIndex)
             Swap(Sumtable, index - 1, index - 2)
-            DTMoveRow(TempSRRules.Tables(0), index - 2, index - 1)
+            DTMoveRow(TempSRRules.Tables(0), index - 2, index)
             lbRulesets.SelectedIndex = index - 1
         End If
     End Sub
@@ -386,6 +386,9 @@ Public Class frmVE1
 
     Private Sub RuleUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRuleUp.Click
         Dim RowIndex As Integer = dgvRules.CurrentCell.RowIndex
+        ' The current cell leaves the moving row first: under Mono a grid whose current row is
+        ' removed moves it onto the new row and starts a new rule there.
+        dgvRules.CurrentCell = dgvRules.Item(0, Math.Max(RowIndex - 1, 0))
         DataTableMoveRow(TempSRRules.Tables(ActiveTable), RowIndex, RowIndex - 1)
         dgvRules.ClearSelection()
         ' On the first row nothing moves, and the selection stays put.
@@ -597,6 +600,11 @@ Public Class frmVE1
             If Description.Length = 0 Then Description = " "
             dgvRules.Rows(RowIndex).Cells(6).Value = Description
         End If
+    End Sub
+
+    Private Sub dgvRules_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvRules.CellEndEdit
+        ' A rule typed in the new row goes into its table at once; Mono's grid would drop it again.
+        BindingContext(dgvRules.DataSource).EndCurrentEdit()
     End Sub
 
     Private Sub btnMove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMove.Click
