@@ -288,19 +288,22 @@ Public Class SearchTests
     End Sub
 
     <Fact>
-    Public Sub Rule_editor_keeps_a_rule_typed_in_the_new_row()
+    Public Sub Rule_editor_keeps_the_rules_typed_in_the_blank_row_at_the_end()
         Dim file = RuleFile("rules6.xml", {"2|Typos"}, {"0|1|0|0|teh|the|teh", "0|1|0|0|adn|and|adn"})
         EditRules(file, Sub(editor)
                             editor.lbRulesets.SelectedIndex = 0
                             editor.btnRuleSetLoad.PerformClick()
                             Dim grid = editor.dgvRules
-                            grid.CurrentCell = grid(4, 2)
-                            grid.BeginEdit(True)
-                            grid.EditingControl.Text = "foo"
-                            grid.CurrentCell = grid(5, grid.CurrentCell.RowIndex)
+                            For Each search In {"foo", "bar"}
+                                grid.CurrentCell = grid(4, grid.Rows.Count - 1)
+                                grid.BeginEdit(True)
+                                grid.EditingControl.Text = search
+                                grid.CurrentCell = grid(5, grid.CurrentCell.RowIndex)
+                                Application.DoEvents()
+                            Next
                             editor.btnSave.PerformClick()
                         End Sub)
-        Assert.Equal("TabelVolgorde=2|Typos;Rules2=0|1|0|0|teh|the|teh,0|1|0|0|adn|and|adn,||||foo||", Dump(file))
+        Assert.Equal("TabelVolgorde=2|Typos;Rules2=0|1|0|0|teh|the|teh,0|1|0|0|adn|and|adn,False|False|False|False|foo||,False|False|False|False|bar||", Dump(file))
     End Sub
 
     <Fact>

@@ -50,6 +50,7 @@ Partial Class frmME1
         resources.ApplyResources(Me.dgvRules, "dgvRules")
         Me.dgvRules.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgvRules.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Wildcards, Me.CaseSens, Me.WholeWord, Me.Search})
+        Me.dgvRules.AllowUserToAddRows = False
         Me.dgvRules.Name = "dgvRules"
         '
         'btnSave

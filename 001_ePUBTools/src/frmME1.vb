@@ -53,6 +53,7 @@ Public Class frmME1
 
     Private Sub Save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         Me.Cursor = Cursors.WaitCursor
+        Array.ForEach(TempMarkRules.Tables(0).Select("Search IS NULL"), AddressOf TempMarkRules.Tables(0).Rows.Remove)
         Try
             LogAppEvent("Creating XML Mark Rule file")
             Dim counter As Integer = 0
@@ -279,9 +280,24 @@ Public Class frmME1
         End If
     End Sub
 
+    Private Sub dgvRules_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgvRules.MouseDown
+        ' Once Tab has left the grid from a cell being edited, Mono's grid takes the keys again only when focused.
+        dgvRules.Focus()
+    End Sub
+
     Private Sub dgvRules_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvRules.CellEndEdit
-        ' A rule typed in the new row goes into the table at once; Mono's grid would drop it again.
-        BindingContext(dgvRules.DataSource).EndCurrentEdit()
+        BeginInvoke(New MethodInvoker(AddressOf AddBlankRule))
+    End Sub
+
+    ''' <summary>
+    ''' As in frmVE1: a blank rule at the end of the table stands in for the grid's own new row,
+    ''' which Mono's grid drops, and a new one follows once it is filled in. Save leaves it out.
+    ''' </summary>
+    Private Sub AddBlankRule() Handles dgvRules.DataSourceChanged
+        Dim rules As DataTable = dgvRules.DataSource
+        BindingContext(rules).EndCurrentEdit()
+        Dim shown As DataView = rules.DefaultView
+        If shown.Count = 0 OrElse Not IsDBNull(shown(shown.Count - 1)("Search")) Then rules.Rows.Add(False, False, False)
     End Sub
 #End Region
 

@@ -60,6 +60,7 @@ Partial Class frmVE1
         resources.ApplyResources(Me.dgvRules, "dgvRules")
         Me.dgvRules.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgvRules.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Wildcards, Me.Confirm, Me.CaseSens, Me.WholeWord, Me.Search, Me.Replace, Me.Description})
+        Me.dgvRules.AllowUserToAddRows = False
         Me.dgvRules.Name = "dgvRules"
         '
         'Wildcards

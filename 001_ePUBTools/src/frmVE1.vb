@@ -101,6 +101,9 @@ Public Class frmVE1
         Cursor = Cursors.WaitCursor
         Dim fileExtension As String = System.IO.Path.GetExtension(_filename)
         Dim i As Integer = 0
+        For Each rules As DataTable In TempSRRules.Tables
+            If rules.Columns.Contains("Search") Then Array.ForEach(rules.Select("Search IS NULL"), AddressOf rules.Rows.Remove)
+        Next
         Try
             If fileExtension = ".xml" Then
                 LogAppEvent("Creating XML SR file", True)
@@ -602,9 +605,24 @@ Public Class frmVE1
         End If
     End Sub
 
+    Private Sub dgvRules_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgvRules.MouseDown
+        ' Once Tab has left the grid from a cell being edited, Mono's grid takes the keys again only when focused.
+        dgvRules.Focus()
+    End Sub
+
     Private Sub dgvRules_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvRules.CellEndEdit
-        ' A rule typed in the new row goes into its table at once; Mono's grid would drop it again.
-        BindingContext(dgvRules.DataSource).EndCurrentEdit()
+        BeginInvoke(New MethodInvoker(AddressOf AddBlankRule))
+    End Sub
+
+    ''' <summary>
+    ''' Mono's grid drops a rule typed in its own new row, so the grid adds no rows: a blank rule of
+    ''' the shown set stands at its end instead, a new one once it is filled in. Save leaves it out.
+    ''' </summary>
+    Private Sub AddBlankRule() Handles dgvRules.DataSourceChanged
+        Dim rules As DataTable = dgvRules.DataSource
+        BindingContext(rules).EndCurrentEdit()
+        Dim shown As DataView = rules.DefaultView
+        If shown.Count = 0 OrElse Not IsDBNull(shown(shown.Count - 1)("Search")) Then rules.Rows.Add(False, False, False, False)
     End Sub
 
     Private Sub btnMove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMove.Click
