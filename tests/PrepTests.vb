@@ -1,4 +1,4 @@
-Imports System.IO.Packaging
+﻿Imports System.IO.Packaging
 Imports ePUBTools
 Imports Word = Microsoft.Office.Interop.Word
 
@@ -180,17 +180,22 @@ Public Class PrepTests
         Assert.Equal(-1, doc.Range(9, 10).Font.Superscript)
     End Sub
 
+    ' A word answered Ignore is left as it is wherever it comes again, also right after a Yes.
     <Fact>
-    Public Sub SmallCaps_goes_on_past_a_word_answered_No_and_skips_an_ignored_word()
+    Public Sub SmallCaps_goes_on_past_a_word_answered_No_and_leaves_an_ignored_word_after_a_Yes()
         File.Delete(Helper.SmallCapsFile)
-        AddInFixture.OpenDocument("The NASA team met UNESCO staff today." & vbCr & "Later NASA spoke again to the press.")
-        Using d As New DialogDriver("No", "Yes", "btnCSC_Ignore", "btnCSC_nee", "OK")
+        Dim doc = AddInFixture.OpenDocument("The NASA team met UNESCO staff today." & vbCr & "Later NASA spoke to NOAA.")
+        Using d As New DialogDriver("No", "Yes", "btnCSC_Ignore", "btnCSC_ja", "btnCSC_nee", "OK")
             AddInFixture.Ribbon.btnSmallCaps.PerformClick()
-            Assert.Equal(5, d.Seen.Count)
+            Assert.Equal(6, d.Seen.Count)
             Assert.Contains(": NASA?", d.Seen(2))
             Assert.Contains(": UNESCO?", d.Seen(3))
-            Assert.Contains("The procedure has ended.", d.Seen(4))
+            Assert.Contains(": NOAA?", d.Seen(4))
+            Assert.Contains("The procedure has ended.", d.Seen(5))
         End Using
+        Assert.Equal(-1, doc.Range(18, 24).Font.SmallCaps)
+        Assert.Equal(0, doc.Range(4, 8).Font.SmallCaps)
+        Assert.Equal(0, doc.Range(44, 48).Font.SmallCaps)
     End Sub
 
     <Fact>

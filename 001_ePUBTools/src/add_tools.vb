@@ -173,7 +173,8 @@ uitstap2:
                     Helper.wordapp.ActiveWindow.ScrollIntoView(Helper.wordapp.Selection.Range, True)
                     Helper.SetCursorPos(True)
                     ' Words the user chose to ignore earlier in this pass are not asked about
-                    ' again. The list is not saved.
+                    ' again. The list is not saved. A skipped word leaves no earlier Yes standing.
+                    CSCOK = False
                     If IgnoreList.Contains(CurrentWord) Then
                         CSCNO = True
                     ElseIf r.Text.Length > 0 Then
