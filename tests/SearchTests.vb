@@ -1,4 +1,4 @@
-Imports ePUBTools
+﻿Imports ePUBTools
 Imports Word = Microsoft.Office.Interop.Word
 
 <Collection("AddIn")>
@@ -287,23 +287,33 @@ Public Class SearchTests
         If failure IsNot Nothing Then Throw failure
     End Sub
 
+    ' Rules typed into the blank row at the end, with no description, are saved and Search and Replace runs them.
     <Fact>
-    Public Sub Rule_editor_keeps_the_rules_typed_in_the_blank_row_at_the_end()
-        Dim file = RuleFile("rules6.xml", {"2|Typos"}, {"0|1|0|0|teh|the|teh", "0|1|0|0|adn|and|adn"})
+    Public Sub Rule_editor_keeps_the_rules_typed_in_the_blank_row_at_the_end_and_Search_and_Replace_runs_them()
+        Dim file = Chosen(RuleFile("rules6.xml", {"2|Typos"}, {"0|0|1|1|teh|the|teh"}))
         EditRules(file, Sub(editor)
                             editor.lbRulesets.SelectedIndex = 0
                             editor.btnRuleSetLoad.PerformClick()
                             Dim grid = editor.dgvRules
-                            For Each search In {"foo", "bar"}
-                                grid.CurrentCell = grid(4, grid.Rows.Count - 1)
-                                grid.BeginEdit(True)
-                                grid.EditingControl.Text = search
-                                grid.CurrentCell = grid(5, grid.CurrentCell.RowIndex)
+                            For Each rule In {"Tehran|Teheran", "adn|and"}
+                                Dim row = grid.Rows.Count - 1
+                                For col = 4 To 5
+                                    grid.CurrentCell = grid(col, row)
+                                    grid.BeginEdit(True)
+                                    grid.EditingControl.Text = rule.Split("|"c)(col - 4)
+                                Next
+                                grid.CurrentCell = grid(6, row)
                                 Application.DoEvents()
                             Next
                             editor.btnSave.PerformClick()
                         End Sub)
-        Assert.Equal("TabelVolgorde=2|Typos;Rules2=0|1|0|0|teh|the|teh,0|1|0|0|adn|and|adn,False|False|False|False|foo||,False|False|False|False|bar||", Dump(file))
+        Assert.Equal("TabelVolgorde=2|Typos;Rules2=0|0|1|1|teh|the|teh,False|False|False|False|Tehran|Teheran| ,False|False|False|False|adn|and| ", Dump(file))
+        AddInFixture.OpenDocument("teh trip to Tehran adn back")
+        Using New DialogDriver("Yes", "OK")
+            AddInFixture.Ribbon.btnZoekVervang.PerformClick()
+        End Using
+        Assert.Equal("the trip to Teheran and back", Text())
+        AddInFixture.CloseAll()
     End Sub
 
     <Fact>

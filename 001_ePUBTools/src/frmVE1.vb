@@ -611,6 +611,8 @@ Public Class frmVE1
     End Sub
 
     Private Sub dgvRules_CellEndEdit(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvRules.CellEndEdit
+        ' Mono does not validate a rule typed into the blank rule when the row is left.
+        dgvRules_RowValidating(sender, New DataGridViewCellCancelEventArgs(e.ColumnIndex, e.RowIndex))
         BeginInvoke(New MethodInvoker(AddressOf AddBlankRule))
     End Sub
 
@@ -642,6 +644,8 @@ Public Class frmVE1
         ' used in the "Rules" name.
         If table2move = "cancel" Then Exit Sub
         Dim rulestable As Data.DataTable = TempSRRules.Tables("Rules" & table2move)
+        ' A set shown before ends in its blank rule; it goes, and comes back at the end when the set is shown.
+        Array.ForEach(rulestable.Select("Search IS NULL"), AddressOf rulestable.Rows.Remove)
         ' Each selected row is copied by position into the target rule set, then removed from the
         ' grid.
         For Each row As DataGridViewRow In dgvRules.SelectedRows
