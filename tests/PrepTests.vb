@@ -1,4 +1,4 @@
-﻿Imports System.IO.Packaging
+Imports System.IO.Packaging
 Imports ePUBTools
 Imports Word = Microsoft.Office.Interop.Word
 

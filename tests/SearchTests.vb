@@ -1,4 +1,4 @@
-﻿Imports ePUBTools
+Imports ePUBTools
 Imports Word = Microsoft.Office.Interop.Word
 
 <Collection("AddIn")>
