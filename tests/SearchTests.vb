@@ -263,7 +263,7 @@ Public Class SearchTests
 
     ' Opens the rule editor from Settings > Search/Replace on the rule file, works it, then leaves the
     ' settings unsaved (the pane's rule file type stays as the other tests chose it).
-    Private Shared Sub EditRules(file As String, work As Action(Of frmVE1))
+    Private Shared Sub EditRules(file As String, work As Action(Of frmVE1), ParamArray answers As Object())
         Chosen(file)
         Dim settings = Later(Sub(f)
                                  DirectCast(f, SettingsDialog).lvOptions.Items(3).Selected = True
@@ -281,20 +281,26 @@ Public Class SearchTests
                                  f.Close()
                              End Try
                          End Sub)
-        Using New DialogDriver(settings, "OK", edit)
+        Using New DialogDriver({settings, "OK", edit}.Concat(answers).ToArray())
             AddInFixture.Ribbon.btnHTMLSettings.PerformClick()
         End Using
         If failure IsNot Nothing Then Throw failure
     End Sub
 
-    ' Rules typed into the blank row at the end, with no description, are saved and Search and Replace runs them.
+    ' Rules typed into the blank row at the end, with no description, are saved and Search and Replace runs them,
+    ' also the first rule of a set added with Add.
     <Fact>
     Public Sub Rule_editor_keeps_the_rules_typed_in_the_blank_row_at_the_end_and_Search_and_Replace_runs_them()
         Dim file = Chosen(RuleFile("rules6.xml", {"2|Typos"}, {"0|0|1|1|teh|the|teh"}))
+        Dim newSet As Action(Of Form) = Sub(f)
+                                            DialogDriver.FindAll(Of TextBox)(f).First().Text = "Cities"
+                                            DialogDriver.Press(f, "OK")
+                                        End Sub
         EditRules(file, Sub(editor)
-                            editor.lbRulesets.SelectedIndex = 0
-                            editor.btnRuleSetLoad.PerformClick()
+                            editor.btnAddRuleSet.PerformClick()
                             Dim grid = editor.dgvRules
+                            editor.lbRulesets.SelectedIndex = 1
+                            editor.btnRuleSetLoad.PerformClick()
                             For Each rule In {"Tehran|Teheran", "adn|and"}
                                 Dim row = grid.Rows.Count - 1
                                 For col = 4 To 5
@@ -306,10 +312,10 @@ Public Class SearchTests
                                 Application.DoEvents()
                             Next
                             editor.btnSave.PerformClick()
-                        End Sub)
-        Assert.Equal("TabelVolgorde=2|Typos;Rules2=0|0|1|1|teh|the|teh,False|False|False|False|Tehran|Teheran| ,False|False|False|False|adn|and| ", Dump(file))
+                        End Sub, newSet)
+        Assert.Equal("TabelVolgorde=2|Typos,3|Cities;Rules2=0|0|1|1|teh|the|teh;Rules3=False|False|False|False|Tehran|Teheran| ,False|False|False|False|adn|and| ", Dump(file))
         AddInFixture.OpenDocument("teh trip to Tehran adn back")
-        Using New DialogDriver("Yes", "OK")
+        Using New DialogDriver("Yes", "Yes", "OK")
             AddInFixture.Ribbon.btnZoekVervang.PerformClick()
         End Using
         Assert.Equal("the trip to Teheran and back", Text())

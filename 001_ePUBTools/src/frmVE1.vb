@@ -619,12 +619,13 @@ Public Class frmVE1
     ''' <summary>
     ''' Mono's grid drops a rule typed in its own new row, so the grid adds no rows: a blank rule of
     ''' the shown set stands at its end instead, a new one once it is filled in. Save leaves it out.
+    ''' It holds what RowValidating gives a rule, which it skips for the first rule of a set.
     ''' </summary>
     Private Sub AddBlankRule() Handles dgvRules.DataSourceChanged
         Dim rules As DataTable = dgvRules.DataSource
         BindingContext(rules).EndCurrentEdit()
         Dim shown As DataView = rules.DefaultView
-        If shown.Count = 0 OrElse Not IsDBNull(shown(shown.Count - 1)("Search")) Then rules.Rows.Add(False, False, False, False)
+        If shown.Count = 0 OrElse Not IsDBNull(shown(shown.Count - 1)("Search")) Then rules.Rows.Add(False, False, False, False, Nothing, Nothing, " ")
     End Sub
 
     Private Sub btnMove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMove.Click
