@@ -625,7 +625,11 @@ Public Class frmVE1
         Dim rules As DataTable = dgvRules.DataSource
         BindingContext(rules).EndCurrentEdit()
         Dim shown As DataView = rules.DefaultView
-        If shown.Count = 0 OrElse Not IsDBNull(shown(shown.Count - 1)("Search")) Then rules.Rows.Add(False, False, False, False, Nothing, Nothing, " ")
+        If shown.Count = 0 OrElse Not IsDBNull(shown(shown.Count - 1)("Search")) Then
+            Dim blank As DataRow = rules.Rows.Add(False, False, False, False)
+            ' A set read from a file where none of its rules has a description has no such column.
+            If rules.Columns.Contains("Description") Then blank("Description") = " "
+        End If
     End Sub
 
     Private Sub btnMove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMove.Click
