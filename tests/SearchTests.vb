@@ -291,7 +291,7 @@ Public Class SearchTests
     ' also the first rule of a set added with Add.
     <Fact>
     Public Sub Rule_editor_keeps_the_rules_typed_in_the_blank_row_at_the_end_and_Search_and_Replace_runs_them()
-        Dim file = Chosen(RuleFile("rules6.xml", {"2|Typos"}, {"0|0|1|1|teh|the|teh"}))
+        Dim file = RuleFile("rules6.xml", {"2|Typos"}, {"0|0|1|1|teh|the|teh"})
         Dim newSet As Action(Of Form) = Sub(f)
                                             DialogDriver.FindAll(Of TextBox)(f).First().Text = "Cities"
                                             DialogDriver.Press(f, "OK")
