@@ -169,13 +169,14 @@ Module analysis
 
     Private Sub Count_SoftHyphens()
         Dim nohyph As Double = 0
+        wordapp.Selection.HomeKey(Unit:=WdUnits.wdStory)
 
         With wordapp.Selection.Find
             .ClearFormatting()
             ' ^- is Word's code for an optional (soft) hyphen.
             .Text = "^-"
             .Forward = True
-            .Wrap = WdFindWrap.wdFindContinue
+            .Wrap = WdFindWrap.wdFindStop
             .MatchWildcards = False
             .Execute()
             Do While .Found = True
@@ -189,13 +190,14 @@ Module analysis
 
     Private Sub Count_Brokenparagraphs()
         Dim brokenCnt As Integer = 0
+        wordapp.Selection.HomeKey(Unit:=WdUnits.wdStory)
         With wordapp.Selection.Find
             .ClearFormatting()
             ' A paragraph that ends in a lower case letter, comma, colon or semicolon and is followed
             ' by one that starts in lower case is taken as one paragraph broken in two.
             .Text = "[,:;a-z]^13[a-z]"
             .Forward = True
-            .Wrap = WdFindWrap.wdFindContinue
+            .Wrap = WdFindWrap.wdFindStop
             .MatchWildcards = True
             .Execute()
             Do While .Found = True
@@ -346,7 +348,7 @@ Module analysis
             ' the triple search below.
             .Text = "^13^13"
             .Forward = True
-            .Wrap = WdFindWrap.wdFindContinue
+            .Wrap = WdFindWrap.wdFindStop
             .MatchWildcards = False
             .Execute()
             Do While .Found = True
@@ -362,7 +364,7 @@ Module analysis
             .ClearFormatting()
             .Text = "^13^13^13"
             .Forward = True
-            .Wrap = WdFindWrap.wdFindContinue
+            .Wrap = WdFindWrap.wdFindStop
             .MatchWildcards = False
             .Execute()
             Do While .Found = True
@@ -383,7 +385,7 @@ Module analysis
             .ClearFormatting()
             .Text = "^t"
             .Forward = True
-            .Wrap = WdFindWrap.wdFindContinue
+            .Wrap = WdFindWrap.wdFindStop
             .MatchWildcards = False
             .Execute()
             Do While .Found = True
@@ -398,9 +400,9 @@ Module analysis
             ' This is a wildcard search for runs of two or more tabs. The separator inside {n,}
             ' follows the locale's list separator, so it is read from Word rather than hard-coded
             ' as a comma.
-            .Text = "^t{2" & wordapp(WdInternationalIndex.wdListSeparator) & "}"
+            .Text = "^t{2" & wordapp.International(WdInternationalIndex.wdListSeparator) & "}"
             .Forward = True
-            .Wrap = WdFindWrap.wdFindContinue
+            .Wrap = WdFindWrap.wdFindStop
             .MatchWildcards = True
             .Execute()
             Do While .Found = True
@@ -506,7 +508,7 @@ Module analysis
             .Text = "^0147"
             .Replacement.Text = ""
             .Forward = True
-            .Wrap = WdFindWrap.wdFindContinue
+            .Wrap = WdFindWrap.wdFindStop
             .Format = False
             .MatchCase = False
             .MatchWholeWord = False
@@ -554,7 +556,7 @@ Module analysis
             .Text = "^0148"
             .Replacement.Text = ""
             .Forward = True
-            .Wrap = WdFindWrap.wdFindContinue
+            .Wrap = WdFindWrap.wdFindStop
             .Format = False
             .MatchCase = False
             .MatchWholeWord = False
@@ -607,7 +609,7 @@ Module analysis
             .Text = "^0145"
             .Replacement.Text = ""
             .Forward = True
-            .Wrap = WdFindWrap.wdFindContinue
+            .Wrap = WdFindWrap.wdFindStop
             .Format = False
             .MatchCase = False
             .MatchWholeWord = False
@@ -650,7 +652,7 @@ Module analysis
             .Text = "^0146"
             .Replacement.Text = ""
             .Forward = False
-            .Wrap = WdFindWrap.wdFindContinue
+            .Wrap = WdFindWrap.wdFindStop
             .Format = False
             .MatchCase = False
             .MatchWholeWord = False
