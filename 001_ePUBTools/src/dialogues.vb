@@ -105,7 +105,7 @@ RepeatChecks1:
             .Text = "^0" & StartQuote
             .Replacement.Text = ""
             .Forward = True
-            .Wrap = Word.WdFindWrap.wdFindContinue
+            .Wrap = Word.WdFindWrap.wdFindStop
             .Format = False
             .MatchCase = False
             .MatchWholeWord = False
@@ -240,7 +240,7 @@ RepeatChecks1:
             .Text = "^0" & EndQuote
             .Replacement.Text = ""
             .Forward = False 'Set search direction backward
-            .Wrap = Word.WdFindWrap.wdFindContinue
+            .Wrap = Word.WdFindWrap.wdFindStop
             .Format = False
             .MatchCase = False
             .MatchWholeWord = False
