@@ -134,6 +134,12 @@ Public Class HtmlTests
         Assert.Equal(math + "math", XElement.Load(Path.Combine(mml, "Equation001.mml")).Name)
         Assert.Equal({"mfrac", "msup"}, {1, 2}.Select(Function(n) XElement.Load(Path.Combine(mml, "Equation00" & n & ".mml")).Elements().First().Name.LocalName))
         Assert.Equal({"Equation001.svg", "Equation002.svg"}, Directory.GetFiles(svg).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
+        ' Cancelling the folder dialog ends the job: nothing is written (not to the root) and no end message is shown.
+        Using d As New DialogDriver("Cancel", "OK")
+            AddInFixture.Ribbon.btnMathML.PerformClick()
+            Assert.Equal(1, d.Seen.Count)
+        End Using
+        Assert.Empty(Directory.GetFiles("/", "Equation*"))
         Settings("StoreEquationsSVG", "True")
         Using New DialogDriver("OK")
             AddInFixture.Ribbon.btnExport.PerformClick()

@@ -41,12 +41,15 @@ Module Equations
                     Dim objFolderDialog As New FolderBrowserDialog
                     If objFolderDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
                         equationpath = objFolderDialog.SelectedPath
+                    Else
+                        wordapp.Options.OMathCopyLF = saveOMlf
+                        Exit Sub
                     End If
                 Else
                     equationpath = worddoc.Path
                 End If
             End If
-            For Each Equation As OMath In worddoc.OMaths
+            For Each Equation As OMath In worddoc.OMaths.Cast(Of OMath).ToList()
                 ' Numbers start at 1 and are padded to three digits, so the first file is
                 ' Equation001.mml. From 1000 on the number simply grows to four digits.
                 Dim fname As String = equationpath & "\Equation" & n.ToString(format) & ".mml"
