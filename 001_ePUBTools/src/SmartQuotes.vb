@@ -57,8 +57,8 @@ Module SmartQuotes
     End Sub
 
     Public Function load_array() As Array
-        ' The array has 16 rows, filled from 0 to 14, and smarten_quotes loops to UBound.
-        Dim smartasarray(,) As String = New String(15, 1) {}
+        ' The array has 15 rows, filled from 0 to 14, and smarten_quotes loops to UBound.
+        Dim smartasarray(,) As String = New String(14, 1) {}
         smartasarray(0, 0) = "'"
         smartasarray(0, 1) = "'"
         smartasarray(1, 0) = """"
