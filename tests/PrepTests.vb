@@ -180,22 +180,28 @@ Public Class PrepTests
         Assert.Equal(-1, doc.Range(9, 10).Font.Superscript)
     End Sub
 
-    ' A word answered Ignore is left as it is wherever it comes again, also right after a Yes.
+    ' A word answered Ignore is left as it is wherever it comes again, also right after a Yes; a word
+    ' before a tab is asked about and formatted without the tab; capitals run into lower case (NASAs) are
+    ' passed over.
     <Fact>
     Public Sub SmallCaps_goes_on_past_a_word_answered_No_and_leaves_an_ignored_word_after_a_Yes()
         File.Delete(Helper.SmallCapsFile)
-        Dim doc = AddInFixture.OpenDocument("The NASA team met UNESCO staff today." & vbCr & "Later NASA spoke to NOAA.")
-        Using d As New DialogDriver("No", "Yes", "btnCSC_Ignore", "btnCSC_ja", "btnCSC_nee", "OK")
+        Dim doc = AddInFixture.OpenDocument("The NASA team met UNESCO staff today." & vbCr & "The FBI" & vbTab & "came with NASAs." & vbCr & "Later NASA spoke to NOAA.")
+        Using d As New DialogDriver("No", "Yes", "btnCSC_Ignore", "btnCSC_ja", "btnCSC_ja", "btnCSC_nee", "OK")
             AddInFixture.Ribbon.btnSmallCaps.PerformClick()
-            Assert.Equal(6, d.Seen.Count)
+            Assert.Equal(7, d.Seen.Count)
             Assert.Contains(": NASA?", d.Seen(2))
             Assert.Contains(": UNESCO?", d.Seen(3))
-            Assert.Contains(": NOAA?", d.Seen(4))
-            Assert.Contains("The procedure has ended.", d.Seen(5))
+            Assert.Contains(": FBI?", d.Seen(4))
+            Assert.Contains(": NOAA?", d.Seen(5))
+            Assert.Contains("The procedure has ended.", d.Seen(6))
         End Using
         Assert.Equal(-1, doc.Range(18, 24).Font.SmallCaps)
+        Assert.Equal(-1, doc.Range(42, 45).Font.SmallCaps)
+        Assert.Equal(0, doc.Range(45, 46).Font.SmallCaps)
+        Assert.Equal(0, doc.Range(56, 60).Font.SmallCaps)
         Assert.Equal(0, doc.Range(4, 8).Font.SmallCaps)
-        Assert.Equal(0, doc.Range(44, 48).Font.SmallCaps)
+        Assert.Equal(0, doc.Range(69, 73).Font.SmallCaps)
     End Sub
 
     <Fact>

@@ -76,7 +76,7 @@ Module add_tools
             ' settings. With scapsnum 3 and a comma separator, the pattern becomes
             ' (<[A-Z]{3,})[!a-z]: three or more capitals at a word start, followed by a
             ' non-lowercase character.
-            EmbedSearchText = "(<[A-Z]{" & scapsnum & Helper.wordapp(Microsoft.Office.Interop.Word.WdInternationalIndex.wdListSeparator) & "})[!a-z]"
+            EmbedSearchText = "(<[A-Z]{" & scapsnum & Helper.wordapp.International(Microsoft.Office.Interop.Word.WdInternationalIndex.wdListSeparator) & "})[!a-z]"
             SearchText = EmbedSearchText
             ReplaceText = "\1"
         End If
@@ -123,9 +123,11 @@ Module add_tools
                     Dim length As Long = r.MoveEndUntil("abcdefghijklmnopqrstuvwxyz0123456789")
                     While True
                         LastChar = r.Characters.Last.Text
-                        ' Capitals are dropped without a check. At a separator, the loop stops
+                        ' Capitals are dropped; when none is left (NASAs, whose match ends in a
+                        ' capital), the match is passed over. At a separator, the loop stops
                         ' once the shortened text equals WordTrim of the text before shortening. A
-                        ' digit always ends the loop after being dropped.
+                        ' digit always ends the loop after being dropped. Any other character, such
+                        ' as a tab, is dropped, and the loop stops once the rest equals its WordTrim.
                         Select Case LastChar
                             Case " ", ChrW(160)
                                 LastWord = StringManipulation.WordTrim(r.Text)
@@ -133,6 +135,7 @@ Module add_tools
                                 If LastWord = r.Text Then GoTo uitstap2
                             Case "A" To "Z"
                                 r.MoveEnd(Unit:=Microsoft.Office.Interop.Word.WdUnits.wdCharacter, Count:=-1)
+                                If r.Text = "" Then r = Helper.wordapp.Selection.Range : r.Collapse(Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd) : GoTo uitstap2
                             Case ",", ".", ";", ":", "!", "?", "(", ")", "[", "]", "<", ">", Chr(147), Chr(148), Chr(132), """", Chr(145), Chr(146), Chr(130), "'", "«", "»", "¿", "¡", "-", Chr(150), Chr(151), Chr(152)
                                 LastWord = StringManipulation.WordTrim(r.Text)
                                 r.MoveEnd(Unit:=Microsoft.Office.Interop.Word.WdUnits.wdCharacter, Count:=-1)
@@ -145,6 +148,9 @@ Module add_tools
                                 LastWord = StringManipulation.WordTrim(r.Text)
                                 r.MoveEnd(Unit:=Microsoft.Office.Interop.Word.WdUnits.wdCharacter, Count:=-1)
                                 GoTo uitstap2
+                            Case Else
+                                r.MoveEnd(Unit:=Microsoft.Office.Interop.Word.WdUnits.wdCharacter, Count:=-1)
+                                If StringManipulation.WordTrim(r.Text) = r.Text Then GoTo uitstap2
                         End Select
                     End While
 uitstap2:
