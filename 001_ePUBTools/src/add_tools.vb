@@ -432,7 +432,9 @@ uitstap2:
     Public Sub check_images()
         ConfigOpt.Initialize(Helper.cfgFileName)
         Dim rm As System.Resources.ResourceManager = New System.Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCE1).Assembly)
-        For Each s As Microsoft.Office.Interop.Word.Shape In Helper.worddoc.Shapes
+        ' A converted shape leaves Shapes, so they are taken from the end.
+        For n As Integer = Helper.worddoc.Shapes.Count To 1 Step -1
+            Dim s As Microsoft.Office.Interop.Word.Shape = Helper.worddoc.Shapes(n)
             Try
                 ' Shapes that cannot be converted stay floating. They are then not in InlineShapes
                 ' and are never offered below.
@@ -444,7 +446,9 @@ uitstap2:
         If ConfigOpt.GetBool("EmbedImage") Then
             OpenePUB.repair_images() 'Needed because ConvertToInlineShape() fails on some linked Pictures.
         End If
-        For Each i As Microsoft.Office.Interop.Word.InlineShape In Helper.worddoc.InlineShapes
+        ' n images are left. A deleted one leaves InlineShapes, and the next takes its index.
+        For n As Integer = Helper.worddoc.InlineShapes.Count To 1 Step -1
+            Dim i As Microsoft.Office.Interop.Word.InlineShape = Helper.worddoc.InlineShapes(Helper.worddoc.InlineShapes.Count - n + 1)
             Dim rr As Microsoft.Office.Interop.Word.Range = i.Range
             i.Select()
             Helper.wordapp.ActiveWindow.ScrollIntoView(i.Range, True)
@@ -501,7 +505,9 @@ uitstap2:
         Dim rm As System.Resources.ResourceManager = New System.Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCE1).Assembly)
         Dim linkUserResponse As Boolean = False
         ConfigOpt.Initialize(Helper.cfgFileName)
-        For Each i As Microsoft.Office.Interop.Word.InlineShape In Helper.worddoc.InlineShapes
+        ' n images are left. A deleted one leaves InlineShapes, and the next takes its index.
+        For n As Integer = Helper.worddoc.InlineShapes.Count To 1 Step -1
+            Dim i As Microsoft.Office.Interop.Word.InlineShape = Helper.worddoc.InlineShapes(Helper.worddoc.InlineShapes.Count - n + 1)
             Dim rr As Microsoft.Office.Interop.Word.Range = i.Range
             i.Select()
             Helper.wordapp.ActiveWindow.ScrollIntoView(i.Range, True)
@@ -572,8 +578,9 @@ uitstap2:
         If Helper.worddoc.TrackRevisions Then TDialog.Show(rm.GetString("trackchanges"), rm.GetString("warning"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         If Helper.worddoc.Revisions.Count > 0 Then TDialog.Show(rm.GetString("revisionsfound"), rm.GetString("warning"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
-        For Each c As Object In Helper.worddoc.Comments
-            c.delete()
+        ' A deleted comment leaves Comments, so they are taken from the end.
+        For c As Integer = Helper.worddoc.Comments.Count To 1 Step -1
+            Helper.worddoc.Comments(c).Delete()
         Next
         ' Tracking is switched off first so later edits are not recorded as new revisions.
         Helper.worddoc.TrackRevisions = False

@@ -309,6 +309,11 @@ Namespace Microsoft.Office.Interop.Word
                 Return Doc.ShapeList.Count
             End Get
         End Property
+        Default Public ReadOnly Property Item(Index As Object) As Shape
+            Get
+                Return Doc.ShapeList(CInt(Index) - 1)
+            End Get
+        End Property
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Doc.ShapeList.ToList().GetEnumerator()
         End Function
@@ -773,6 +778,11 @@ Namespace Microsoft.Office.Interop.Word
         Public ReadOnly Property Count As Integer
             Get
                 Return Doc.CommentList.Count
+            End Get
+        End Property
+        Default Public ReadOnly Property Item(Index As Integer) As Comment
+            Get
+                Return Doc.CommentList(Index - 1)
             End Get
         End Property
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
