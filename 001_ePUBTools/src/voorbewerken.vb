@@ -328,8 +328,8 @@ Module voorbewerken
             ApplyPropsTo:=4, FacingPages:=0, HeaderDistance:="0", FooterDistance:="0", OddAndEvenPages:=0, DifferentFirstPage:=0,
             Endnotes:=1, LineNum:=0, CountBy:=0, TwoOnOne:=0, GutterPosition:=0, LayoutMode:=0, DocFontName:="",
             FirstPageOnLeft:=0, SectionType:=1, FolioPrint:=0, ReverseFolio:=0, FolioPages:=1)
-        worddoc.Selection.WholeStory()
-        worddoc.Selection.ParagraphFormat.Alignment = Microsoft.Office.Interop.Word.WdParagraphAlignment.wdAlignParagraphLeft
+        wordapp.Selection.WholeStory()
+        wordapp.Selection.ParagraphFormat.Alignment = Microsoft.Office.Interop.Word.WdParagraphAlignment.wdAlignParagraphLeft
 
     End Sub
 
@@ -387,7 +387,9 @@ Module voorbewerken
         Dim s As Microsoft.Office.Interop.Word.Shape
         Dim resman As New System.Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCE1).Assembly)
 
-        For Each s In worddoc.Shapes
+        ' A converted shape leaves Shapes, so they are taken from the end.
+        For i As Integer = worddoc.Shapes.Count To 1 Step -1
+            s = worddoc.Shapes(i)
             'Only pictures, not text boxes
             If s.Type <> Microsoft.Office.Core.MsoShapeType.msoTextBox Then
                 Try
@@ -420,8 +422,9 @@ Module voorbewerken
             lprng = Nothing
         Next
 
-        'Remove the numbering of all non-bulleted lists
-        For Each lt In worddoc.Lists
+        'Remove the numbering of all non-bulleted lists (from the end, as such a list leaves Lists)
+        For ii = worddoc.Lists.Count To 1 Step -1
+            lt = worddoc.Lists(ii)
             If lt.Range.ListFormat.ListType <> Microsoft.Office.Interop.Word.WdListType.wdListBullet Then
                 Dim AListRange As Microsoft.Office.Interop.Word.Range = lt.Range
                 AListRange.MoveEnd(Microsoft.Office.Interop.Word.WdUnits.wdCharacter, -1)
@@ -450,7 +453,9 @@ Module voorbewerken
         li = worddoc.Lists.Count
 
         'Replace all unnumbered lists with text
-        For Each lt In worddoc.Lists
+        ' li lists are left. A converted one leaves Lists, and the next takes its index.
+        For li = worddoc.Lists.Count To 1 Step -1
+            lt = worddoc.Lists(worddoc.Lists.Count - li + 1)
             lt.ListParagraphs(1).Range.Select()
             wordapp.ActiveWindow.ScrollIntoView(lt.ListParagraphs(1), True)
             SetCursorPos(False)

@@ -156,11 +156,6 @@ Namespace Microsoft.Office.Interop.Word
                 Return Win
             End Get
         End Property
-        Public ReadOnly Property Selection As Selection
-            Get
-                Return Sel
-            End Get
-        End Property
         Public ReadOnly Property WordOpenXML As String
             Get
                 Return DocxIO.FlatXml(Me, Nothing)
