@@ -76,7 +76,7 @@ Module add_tools
             ' settings. With scapsnum 3 and a comma separator, the pattern becomes
             ' (<[A-Z]{3,})[!a-z]: three or more capitals at a word start, followed by a
             ' non-lowercase character.
-            EmbedSearchText = "(<[A-Z]{" & scapsnum & Helper.wordapp(Microsoft.Office.Interop.Word.WdInternationalIndex.wdListSeparator) & "})[!a-z]"
+            EmbedSearchText = "(<[A-Z]{" & scapsnum & Helper.wordapp.International(Microsoft.Office.Interop.Word.WdInternationalIndex.wdListSeparator) & "})[!a-z]"
             SearchText = EmbedSearchText
             ReplaceText = "\1"
         End If
@@ -123,9 +123,11 @@ Module add_tools
                     Dim length As Long = r.MoveEndUntil("abcdefghijklmnopqrstuvwxyz0123456789")
                     While True
                         LastChar = r.Characters.Last.Text
-                        ' Capitals are dropped without a check. At a separator, the loop stops
+                        ' Capitals are dropped; when none is left (NASAs, whose match ends in a
+                        ' capital), the match is passed over. At a separator, the loop stops
                         ' once the shortened text equals WordTrim of the text before shortening. A
-                        ' digit always ends the loop after being dropped.
+                        ' digit always ends the loop after being dropped. Any other character, such
+                        ' as a tab, is dropped, and the loop stops once the rest equals its WordTrim.
                         Select Case LastChar
                             Case " ", ChrW(160)
                                 LastWord = StringManipulation.WordTrim(r.Text)
@@ -133,6 +135,7 @@ Module add_tools
                                 If LastWord = r.Text Then GoTo uitstap2
                             Case "A" To "Z"
                                 r.MoveEnd(Unit:=Microsoft.Office.Interop.Word.WdUnits.wdCharacter, Count:=-1)
+                                If r.Text = "" Then r = Helper.wordapp.Selection.Range : r.Collapse(Microsoft.Office.Interop.Word.WdCollapseDirection.wdCollapseEnd) : GoTo uitstap2
                             Case ",", ".", ";", ":", "!", "?", "(", ")", "[", "]", "<", ">", Chr(147), Chr(148), Chr(132), """", Chr(145), Chr(146), Chr(130), "'", "«", "»", "¿", "¡", "-", Chr(150), Chr(151), Chr(152)
                                 LastWord = StringManipulation.WordTrim(r.Text)
                                 r.MoveEnd(Unit:=Microsoft.Office.Interop.Word.WdUnits.wdCharacter, Count:=-1)
@@ -145,6 +148,9 @@ Module add_tools
                                 LastWord = StringManipulation.WordTrim(r.Text)
                                 r.MoveEnd(Unit:=Microsoft.Office.Interop.Word.WdUnits.wdCharacter, Count:=-1)
                                 GoTo uitstap2
+                            Case Else
+                                r.MoveEnd(Unit:=Microsoft.Office.Interop.Word.WdUnits.wdCharacter, Count:=-1)
+                                If StringManipulation.WordTrim(r.Text) = r.Text Then GoTo uitstap2
                         End Select
                     End While
 uitstap2:
@@ -426,7 +432,9 @@ uitstap2:
     Public Sub check_images()
         ConfigOpt.Initialize(Helper.cfgFileName)
         Dim rm As System.Resources.ResourceManager = New System.Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCE1).Assembly)
-        For Each s As Microsoft.Office.Interop.Word.Shape In Helper.worddoc.Shapes
+        ' A converted shape leaves Shapes, so they are taken from the end.
+        For n As Integer = Helper.worddoc.Shapes.Count To 1 Step -1
+            Dim s As Microsoft.Office.Interop.Word.Shape = Helper.worddoc.Shapes(n)
             Try
                 ' Shapes that cannot be converted stay floating. They are then not in InlineShapes
                 ' and are never offered below.
@@ -438,7 +446,9 @@ uitstap2:
         If ConfigOpt.GetBool("EmbedImage") Then
             OpenePUB.repair_images() 'Needed because ConvertToInlineShape() fails on some linked Pictures.
         End If
-        For Each i As Microsoft.Office.Interop.Word.InlineShape In Helper.worddoc.InlineShapes
+        ' n images are left. A deleted one leaves InlineShapes, and the next takes its index.
+        For n As Integer = Helper.worddoc.InlineShapes.Count To 1 Step -1
+            Dim i As Microsoft.Office.Interop.Word.InlineShape = Helper.worddoc.InlineShapes(Helper.worddoc.InlineShapes.Count - n + 1)
             Dim rr As Microsoft.Office.Interop.Word.Range = i.Range
             i.Select()
             Helper.wordapp.ActiveWindow.ScrollIntoView(i.Range, True)
@@ -495,7 +505,9 @@ uitstap2:
         Dim rm As System.Resources.ResourceManager = New System.Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCE1).Assembly)
         Dim linkUserResponse As Boolean = False
         ConfigOpt.Initialize(Helper.cfgFileName)
-        For Each i As Microsoft.Office.Interop.Word.InlineShape In Helper.worddoc.InlineShapes
+        ' n images are left. A deleted one leaves InlineShapes, and the next takes its index.
+        For n As Integer = Helper.worddoc.InlineShapes.Count To 1 Step -1
+            Dim i As Microsoft.Office.Interop.Word.InlineShape = Helper.worddoc.InlineShapes(Helper.worddoc.InlineShapes.Count - n + 1)
             Dim rr As Microsoft.Office.Interop.Word.Range = i.Range
             i.Select()
             Helper.wordapp.ActiveWindow.ScrollIntoView(i.Range, True)
@@ -566,8 +578,9 @@ uitstap2:
         If Helper.worddoc.TrackRevisions Then TDialog.Show(rm.GetString("trackchanges"), rm.GetString("warning"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
         If Helper.worddoc.Revisions.Count > 0 Then TDialog.Show(rm.GetString("revisionsfound"), rm.GetString("warning"), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
 
-        For Each c As Object In Helper.worddoc.Comments
-            c.delete()
+        ' A deleted comment leaves Comments, so they are taken from the end.
+        For c As Integer = Helper.worddoc.Comments.Count To 1 Step -1
+            Helper.worddoc.Comments(c).Delete()
         Next
         ' Tracking is switched off first so later edits are not recorded as new revisions.
         Helper.worddoc.TrackRevisions = False
