@@ -7,7 +7,7 @@ Public Class SpellingTests
 
     ' Opens the spelling checker on a document with known misspellings, with the engine given
     ' (True = Word's), Debian's en_US as the Hunspell language, an empty default user dictionary
-    ' (newProfile: none yet) and no Word custom dictionary yet.
+    ' (newProfile: none yet) and no Word custom dictionary yet. xqzjvwk has no suggestions.
     Private Shared Function Check(wordEngine As Boolean, Optional newProfile As Boolean = False) As frmCS1
         AddInFixture.CloseAll()
         For Each ext In {".aff", ".dic"}
@@ -23,7 +23,7 @@ Public Class SpellingTests
         ConfigOpt.SetBool("SpellingEngine", wordEngine)
         ConfigOpt.SetString("SpellingLang", "en_US")
         ConfigOpt.Store()
-        AddInFixture.OpenDocument("Teh cat sat on teh mat." & vbCr & "Teh dog barkd at the cat.")
+        AddInFixture.OpenDocument("Teh cat sat on teh mat." & vbCr & "Teh dog barkd at the cat xqzjvwk.")
         AddInFixture.Ribbon.btnSpellCheck.PerformClick()
         Dim f = Application.OpenForms.OfType(Of frmCS1)().Single()
         Assert.EndsWith(If(wordEngine, "Word", "Hunspell"), f.lblSpellingEngine.Text)
@@ -37,15 +37,21 @@ Public Class SpellingTests
     <Fact>
     Public Sub Spelling_with_Words_engine_lists_the_misspellings_and_replaces_the_whole_words()
         Dim f = Check(True)
-        Assert.Equal("barkd 1, teh 1, Teh 2", Listed(f))
+        Assert.Equal("barkd 1, teh 1, Teh 2, xqzjvwk 1", Listed(f))
+        ' The no-suggestions placeholder replaces nothing.
+        f.lstWoord.Items(3).Selected = True
+        f.lbSuggestions.SelectedIndex = 0
+        Using New DialogDriver("OK")
+            f.btnReplace.PerformClick()
+        End Using
         f.lstWoord.Items(1).Selected = True
         Assert.Contains("the", f.lbSuggestions.Items.Cast(Of String))
         f.lbSuggestions.SelectedItem = "the"
         Using New DialogDriver("OK")
             f.btnReplace.PerformClick()
         End Using
-        Assert.Equal("barkd 1, Teh 2", Listed(f))
-        Assert.Equal("Teh cat sat on the mat." & vbCr & "Teh dog barkd at the cat." & vbCr, AddInFixture.App.ActiveDocument.Content.Text)
+        Assert.Equal("barkd 1, Teh 2, xqzjvwk 1", Listed(f))
+        Assert.Equal("Teh cat sat on the mat." & vbCr & "Teh dog barkd at the cat xqzjvwk." & vbCr, AddInFixture.App.ActiveDocument.Content.Text)
         f.btnExit.PerformClick()
         AddInFixture.CloseAll()
     End Sub
@@ -54,11 +60,11 @@ Public Class SpellingTests
     Public Sub Spelling_with_Hunspell_counts_without_case_and_adds_to_the_user_dictionary()
         Dim f = Check(False)
         f.cbCaseSensitive.Checked = False
-        Assert.Equal("barkd 1, teh 3", Listed(f))
+        Assert.Equal("barkd 1, teh 3, xqzjvwk 1", Listed(f))
         f.lstWoord.Items(0).Selected = True
         Assert.Contains("barked", f.lbSuggestions.Items.Cast(Of String))
         f.btnAddToDic.PerformClick()
-        Assert.Equal("teh 3", Listed(f))
+        Assert.Equal("teh 3, xqzjvwk 1", Listed(f))
         f.btnExit.PerformClick()
         Assert.Equal({"barkd"}, File.ReadAllLines(Helper.UserDicDirH & "default.dic"))
         AddInFixture.CloseAll()

@@ -302,12 +302,12 @@ Public Class frmCS1
             RepWord = lbSuggestions.SelectedItem.ToString
         End If
         ' Typed text overrides a selected suggestion whenever it differs from the listed word. If
-        ' neither gives a replacement, nothing is replaced.
+        ' neither gives a replacement, or it is the no-suggestions placeholder, nothing is replaced.
         If tbManualCorrection.Text <> selWoord Then
             RepWord = tbManualCorrection.Text
         End If
 
-        If RepWord.Length = 0 Then Exit Sub
+        If RepWord.Length = 0 Or RepWord = rm.GetString("nosugg") Then Exit Sub
 
         'Ask user for replacement.
 
