@@ -57,6 +57,20 @@ Public Class SpellingTests
     End Sub
 
     <Fact>
+    Public Sub Spelling_with_no_row_selected_leaves_Ignore_Add_to_dictionary_and_the_menu_key_alone()
+        Dim f = Check(True)
+        ' A click in the list sets where the menu key opens the menu; then no row is selected.
+        GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f.lstWoord, {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+        f.lstWoord.SelectedItems.Clear()
+        GetType(frmCS1).GetMethod("ProcessCmdKey", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {New Message(), Keys.Apps})
+        f.btnIgnore.PerformClick()
+        f.btnAddToDic.PerformClick()
+        Assert.Equal("barkd 1, teh 1, Teh 2, xqzjvwk 1", Listed(f))
+        f.btnExit.PerformClick()
+        AddInFixture.CloseAll()
+    End Sub
+
+    <Fact>
     Public Sub Spelling_with_Hunspell_counts_without_case_and_adds_to_the_user_dictionary()
         Dim f = Check(False)
         f.cbCaseSensitive.Checked = False

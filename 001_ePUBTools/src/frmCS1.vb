@@ -360,6 +360,7 @@ Public Class frmCS1
     Private Sub btnIgnore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnIgnore.Click
         'Add word to list of ignored words (DordaraIgnore.txt)
         Dim selWoord As String = ""
+        If lstWoord.SelectedIndices.Count = 0 Then Exit Sub
         Dim curIndex As Integer = lstWoord.SelectedIndices(0)
         If Not lstWoord.SelectedIndices.Count = 0 Then
             selWoord = lstWoord.SelectedItems(0).Text
@@ -643,6 +644,7 @@ Public Class frmCS1
         'with certain options. Also figure out what to show in the submenu replace
         'by.
         Dim rm As New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCS1).Assembly)
+        If lstWoord.SelectedItems.Count = 0 Then Exit Sub
         Dim selWord As String = lstWoord.SelectedItems(0).Text
         Dim Separator1 As New ToolStripSeparator()
 
@@ -949,6 +951,7 @@ Public Class frmCS1
     ''' dictionary switch.
     ''' </summary>
     Private Sub btnAddToDic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddToDic.Click
+        If lstWoord.SelectedItems.Count = 0 Then Exit Sub
         If Not hunspell Is Nothing Then Dim success = hunspell.Add(lstWoord.SelectedItems(0).Text)
         UserDic.Add(lstWoord.SelectedItems(0).Text)
         UserDic = UserDic.Distinct.ToList()
