@@ -71,6 +71,29 @@ Public Class SpellingTests
     End Sub
 
     <Fact>
+    Public Sub Spelling_excludes_shown_words_into_a_new_exclusion_list_on_Exit()
+        Dim folder = AddInFixture.App.CustomDictionaries.ActiveCustomDictionary.Path
+        For Each lex In Directory.GetFiles(folder, "ExcludeDictionary*.lex")
+            File.Delete(lex)
+        Next
+        Dim f = Check(True)
+        Dim exclude As New ToolStripMenuItem(New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCS1).Assembly).GetString("AddToExclude"))
+        f.cbAllWords.Checked = True
+        ' The context menu's item, on a misspelled word and on a correct one.
+        For Each word In {"teh", "cat"}
+            f.lstWoord.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = word).Selected = True
+            f.ContextClick(exclude, EventArgs.Empty)
+        Next
+        f.cbAllWords.Checked = False
+        Assert.Equal("barkd 1, cat 2, teh 1, Teh 2, xqzjvwk 1", Listed(f))
+        f.btnExit.PerformClick()
+        Dim saved = Directory.GetFiles(folder, "ExcludeDictionary*.lex").Single()
+        Assert.Equal({"teh", "cat"}, File.ReadAllLines(saved))
+        File.Delete(saved)
+        AddInFixture.CloseAll()
+    End Sub
+
+    <Fact>
     Public Sub Spelling_with_Hunspell_counts_without_case_and_adds_to_the_user_dictionary()
         Dim f = Check(False)
         f.cbCaseSensitive.Checked = False

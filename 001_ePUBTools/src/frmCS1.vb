@@ -159,7 +159,7 @@ Public Class frmCS1
         ' The exclusion file is rewritten only when a word was excluded this session.
         If ExclusionAdded = True Then
             Dim newfile As String = ExcludeFile
-            System.IO.File.Copy(newfile, IO.Path.ChangeExtension(newfile, ".bck"), True)    'bck is No Valid Extension
+            If System.IO.File.Exists(newfile) Then System.IO.File.Copy(newfile, IO.Path.ChangeExtension(newfile, ".bck"), True)    'bck is No Valid Extension
             Dim Schrijver As New StreamWriter(newfile, False, System.Text.Encoding.Unicode)
             For Each Letter As String In ExcludeWords
                 Schrijver.WriteLine(Letter)
@@ -974,8 +974,8 @@ Public Class frmCS1
         If cbAllWords.Checked = True Then
             ExcludeWords.Add(lstWoord.SelectedItems(0).Text)
             ExcludeWords = ExcludeWords.Distinct.ToList
-            ' Add fails if the word is already in WordCount.
-            WordCount.Add(lstWoord.SelectedItems(0).Text, AllWords(lstWoord.SelectedItems(0).Text))
+            ' A word already in WordCount keeps its entry.
+            WordCount(lstWoord.SelectedItems(0).Text) = AllWords(lstWoord.SelectedItems(0).Text)
             load_list()
             ExclusionAdded = True
 
