@@ -63,6 +63,42 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub Spelling_pane_creates_a_custom_dictionary_only_under_a_name_a_file_can_have()
+        Dim seen As List(Of String) = Nothing, listed As String = "", failure As Exception = Nothing
+        RunSettings(Sub(dlg)
+                        dlg.lvOptions.Items(11).Selected = True
+                        Dim pane = CType(dlg.SettingPanel.Controls(0), UC_spelling)
+                        ' In the custom dictionary window: Create with no name, then with "my/words".
+                        Dim create As Action(Of Form) = Sub(f)
+                                                            Dim acd = CType(f, frmACD)
+                                                            acd.rbHunspell.Checked = True
+                                                            acd.BeginInvoke(New Action(Sub()
+                                                                                           Try
+                                                                                               DialogDriver.Press(acd, "btnCreateCustomDic")
+                                                                                               acd.tbCustomDicName.Text = "my/words"
+                                                                                               DialogDriver.Press(acd, "btnCreateCustomDic")
+                                                                                           Catch ex As Exception
+                                                                                               failure = ex
+                                                                                               acd.Close()
+                                                                                           End Try
+                                                                                       End Sub))
+                                                        End Sub
+                        Using d As New DialogDriver(create, "OK", "OK")
+                            pane.btnCreateCustomDic.PerformClick()
+                            seen = d.Seen
+                        End Using
+                        listed = String.Join(", ", pane.cbCustomDic.Items.Cast(Of String))
+                    End Sub)
+        If failure IsNot Nothing Then Throw New Exception("In the custom dictionary window", failure)
+        Dim rm As New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmACD).Assembly)
+        Assert.Contains(rm.GetString("DicNoName"), seen(1))
+        Assert.Contains(rm.GetString("CustomDicCreated"), seen(2))
+        Assert.False(File.Exists(Helper.UserDicDirH & ".dic"))
+        Assert.Contains("my_words", listed)
+        File.Delete(Helper.UserDicDirH & "my_words.dic")
+    End Sub
+
+    <Fact>
     Public Sub Ribbon_pane_hides_a_button_and_moves_it_to_the_small_icons()
         Dim symbol = AddInFixture.Ribbon.btnSymbol
         Dim oldSize = symbol.ControlSize

@@ -50,10 +50,13 @@ Public Class frmACD
         Else
             UserDicDirH = Helper.UserDicDirH
         End If
-        ' Written back so the user sees the name used, e.g. "my words" becomes "my_words.dic".
-        tbCustomDicName.Text = tbCustomDicName.Text.Replace(" ", "_")
+        ' Written back so the user sees the name used, e.g. "my words" becomes "my_words.dic"; a
+        ' character a file name can't hold becomes "_" too.
+        tbCustomDicName.Text = String.Join("_", tbCustomDicName.Text.Replace(" ", "_").Split(Path.GetInvalidFileNameChars()))
         dicname = tbCustomDicName.Text & ".dic"
-        If File.Exists(UserDicDirH & dicname) Then
+        If tbCustomDicName.Text = "" Then
+            Global.Dordara.TDialog.TDialog.Show(resxMan.GetString("DicNoName"), resxMan.GetString("Information"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+        ElseIf File.Exists(UserDicDirH & dicname) Then
             Global.Dordara.TDialog.TDialog.Show(resxMan.GetString("DicOtherName"), resxMan.GetString("Information"), MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             ' The new file holds only the two-byte UTF-16 byte order mark.

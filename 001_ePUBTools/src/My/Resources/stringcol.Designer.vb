@@ -1028,6 +1028,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        Friend Shared ReadOnly Property DicNoName() As String
+            Get
+                Return ResourceManager.GetString("DicNoName", resourceCulture)
+            End Get
+        End Property
+
         Friend Shared ReadOnly Property DicOtherName() As String
             Get
                 Return ResourceManager.GetString("DicOtherName", resourceCulture)
