@@ -40,10 +40,10 @@ Public Class UC_spelling
         End If
         cbUseMono.Checked = SettingsDialog.UseMonoFont
         Dim sz As Single = CSng(SettingsDialog.MonoFontSize)
-        If sz > 8 And sz < 16 Then
+        If sz >= 8 And sz <= 16 Then
             ' Inverse of the slider mapping in trackFontSize_ValueChanged. For example, size 12.5
-            ' gives (12.5 - 8) * 4 = 18. Sizes of exactly 8 or 16 fail the test above, which
-            ' leaves the slider at its designer value and the size box empty.
+            ' gives (12.5 - 8) * 4 = 18. Sizes outside 8 to 16 fail the test above, which leaves
+            ' the slider at its designer value and the size box empty.
             trackFontSize.Value = CInt(CType((sz - 8) * 4, Single))
             tbFontSize.Text = CType(sz, String)
         End If
