@@ -159,7 +159,7 @@ Public Class frmCS1
         ' The exclusion file is rewritten only when a word was excluded this session.
         If ExclusionAdded = True Then
             Dim newfile As String = ExcludeFile
-            System.IO.File.Copy(newfile, IO.Path.ChangeExtension(newfile, ".bck"), True)    'bck is No Valid Extension
+            If System.IO.File.Exists(newfile) Then System.IO.File.Copy(newfile, IO.Path.ChangeExtension(newfile, ".bck"), True)    'bck is No Valid Extension
             Dim Schrijver As New StreamWriter(newfile, False, System.Text.Encoding.Unicode)
             For Each Letter As String In ExcludeWords
                 Schrijver.WriteLine(Letter)
@@ -302,12 +302,12 @@ Public Class frmCS1
             RepWord = lbSuggestions.SelectedItem.ToString
         End If
         ' Typed text overrides a selected suggestion whenever it differs from the listed word. If
-        ' neither gives a replacement, nothing is replaced.
+        ' neither gives a replacement, or it is the no-suggestions placeholder, nothing is replaced.
         If tbManualCorrection.Text <> selWoord Then
             RepWord = tbManualCorrection.Text
         End If
 
-        If RepWord.Length = 0 Then Exit Sub
+        If RepWord.Length = 0 Or RepWord = rm.GetString("nosugg") Then Exit Sub
 
         'Ask user for replacement.
 
@@ -360,6 +360,7 @@ Public Class frmCS1
     Private Sub btnIgnore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnIgnore.Click
         'Add word to list of ignored words (DordaraIgnore.txt)
         Dim selWoord As String = ""
+        If lstWoord.SelectedIndices.Count = 0 Then Exit Sub
         Dim curIndex As Integer = lstWoord.SelectedIndices(0)
         If Not lstWoord.SelectedIndices.Count = 0 Then
             selWoord = lstWoord.SelectedItems(0).Text
@@ -643,6 +644,7 @@ Public Class frmCS1
         'with certain options. Also figure out what to show in the submenu replace
         'by.
         Dim rm As New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCS1).Assembly)
+        If lstWoord.SelectedItems.Count = 0 Then Exit Sub
         Dim selWord As String = lstWoord.SelectedItems(0).Text
         Dim Separator1 As New ToolStripSeparator()
 
@@ -949,6 +951,7 @@ Public Class frmCS1
     ''' dictionary switch.
     ''' </summary>
     Private Sub btnAddToDic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddToDic.Click
+        If lstWoord.SelectedItems.Count = 0 Then Exit Sub
         If Not hunspell Is Nothing Then Dim success = hunspell.Add(lstWoord.SelectedItems(0).Text)
         UserDic.Add(lstWoord.SelectedItems(0).Text)
         UserDic = UserDic.Distinct.ToList()
@@ -971,8 +974,8 @@ Public Class frmCS1
         If cbAllWords.Checked = True Then
             ExcludeWords.Add(lstWoord.SelectedItems(0).Text)
             ExcludeWords = ExcludeWords.Distinct.ToList
-            ' Add fails if the word is already in WordCount.
-            WordCount.Add(lstWoord.SelectedItems(0).Text, AllWords(lstWoord.SelectedItems(0).Text))
+            ' A word already in WordCount keeps its entry.
+            WordCount(lstWoord.SelectedItems(0).Text) = AllWords(lstWoord.SelectedItems(0).Text)
             load_list()
             ExclusionAdded = True
 
