@@ -265,6 +265,13 @@ Public Class SearchTests
     ' settings unsaved (the pane's rule file type stays as the other tests chose it).
     Private Shared Sub EditRules(file As String, work As Action(Of frmVE1), ParamArray answers As Object())
         Chosen(file)
+        ' The editor first builds the working XML of a rule file new to it and says so (OK). A .docx is
+        ' built here instead: the driver would take the editor, shown while it reads one, for that message.
+        Dim built As Object() = {"OK"}
+        If file.EndsWith(".docx") Then
+            ProcessVervangDoc.CreateVervangXML()
+            built = {}
+        End If
         Dim settings = Later(Sub(f)
                                  DirectCast(f, SettingsDialog).lvOptions.Items(3).Selected = True
                                  DialogDriver.FindAll(Of UC_search)(f).First().btnEditDoc.PerformClick()
@@ -281,7 +288,7 @@ Public Class SearchTests
                                  f.Close()
                              End Try
                          End Sub)
-        Using New DialogDriver({settings, "OK", edit}.Concat(answers).ToArray())
+        Using New DialogDriver(New Object() {settings}.Concat(built).Concat({edit}).Concat(answers).ToArray())
             AddInFixture.Ribbon.btnHTMLSettings.PerformClick()
         End Using
         If failure IsNot Nothing Then Throw failure
@@ -350,6 +357,56 @@ Public Class SearchTests
                         End Sub)
         Assert.Equal("B|C|A", shown)
         Assert.StartsWith("TabelVolgorde=3|B,4|C,2|A;", Dump(file))
+    End Sub
+
+    ' Saved to a .docx: a rule typed with no replacement in place of the first rule leaves no old text in
+    ' its cells. A save that fails (no rule set left, or the file gone) leaves the .docx as it was and
+    ' Word closed; a set can then still be added.
+    <Fact>
+    Public Sub Rule_editor_saves_an_empty_cell_to_a_docx_and_a_failed_save_leaves_the_docx_alone()
+        Dim file = RuleFile("rules10.docx", {"2|Names", "3|Typos"}, {"0|0|0|0|Anna|Anne|name"}, {"0|0|0|0|teh|the|teh"})
+        EditRules(file, Sub(editor)
+                            Dim grid = editor.dgvRules
+                            editor.lbRulesets.SelectedIndex = 0
+                            editor.btnRuleSetLoad.PerformClick()
+                            grid.ClearSelection()
+                            grid.Rows(0).Selected = True
+                            editor.btnDelRows.PerformClick()
+                            grid.CurrentCell = grid(4, 0)
+                            grid.BeginEdit(True)
+                            grid.EditingControl.Text = "zz"
+                            grid.CurrentCell = grid(6, 0)
+                            Application.DoEvents()
+                            editor.btnSave.PerformClick()
+                        End Sub)
+        Chosen(file)
+        ProcessVervangDoc.CreateVervangXML()
+        Assert.Equal("TabelVolgorde=2|Names,3|Typos;Rules2=0|0|0|0|zz|| ;Rules3=0|0|0|0|teh|the|teh", Dump(Helper.xmlSRFile))
+        file = RuleFile("rules11.docx", {"2|Names", "3|Typos"}, {"0|0|0|0|Anna|Anne|name"}, {"0|0|0|0|teh|the|teh"})
+        Dim before = IO.File.ReadAllBytes(file), shown = ""
+        Dim newSet As Action(Of Form) = Sub(f)
+                                            DialogDriver.FindAll(Of TextBox)(f).First().Text = "Extra"
+                                            DialogDriver.Press(f, "OK")
+                                        End Sub
+        EditRules(file, Sub(editor)
+                            editor.lbRulesets.SelectedIndex = 0
+                            editor.btnDelRuleSet.PerformClick()
+                            editor.lbRulesets.SelectedIndex = 0
+                            editor.btnDelRuleSet.PerformClick()
+                            editor.btnSave.PerformClick()
+                            editor.btnAddRuleSet.PerformClick()
+                            shown = String.Join("|", editor.lbRulesets.Items.Cast(Of String))
+                            editor.btnCancel.PerformClick()
+                        End Sub, "Yes", "Yes", "OK", newSet)
+        Assert.Equal("Extra", shown)
+        Assert.Equal(before, IO.File.ReadAllBytes(file))
+        file = RuleFile("rules12.docx", {"2|Names"}, {"0|0|0|0|Anna|Anne|name"})
+        EditRules(file, Sub(editor)
+                            IO.File.Delete(file)
+                            editor.btnSave.PerformClick()
+                            editor.btnCancel.PerformClick()
+                        End Sub, "OK")
+        Assert.False(IO.File.Exists(file))
     End Sub
 
     <Fact>

@@ -50,10 +50,10 @@ Public Class frmVE1
         End If
         DocOpen = True
     End Sub
-    Private Sub SluitVervangingsDocument()
-        ' The document is closed with its changes saved before Word quits. The COM objects are
-        ' then fully released so the hidden Word process can exit.
-        VM4BronDoc.Close(Word.WdSaveOptions.wdSaveChanges)
+    Private Sub SluitVervangingsDocument(Optional ByVal SaveChanges As Word.WdSaveOptions = Word.WdSaveOptions.wdSaveChanges)
+        ' The document, if one was opened, is closed (by default with its changes saved) before
+        ' Word quits. The COM objects are then fully released so the hidden Word process can exit.
+        If Not VM4BronDoc Is Nothing Then VM4BronDoc.Close(SaveChanges)
         wordapp.Quit(False)
         If Not VM4BronDoc Is Nothing Then
             If System.Runtime.InteropServices.Marshal.IsComObject(VM4BronDoc) Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(VM4BronDoc)
@@ -149,6 +149,8 @@ Public Class frmVE1
             ConfigOpt.SetString("CRC32hash", Encryption.CRC32_hash(_filename))
             LogAppEvent("Created XML SR Rule file", True)
         Catch ex As Exception
+            ' A half-written rule document is closed unsaved, and the hidden Word quits.
+            If DocOpen Then SluitVervangingsDocument(Word.WdSaveOptions.wdDoNotSaveChanges)
             LogAppEvent("Error writing SR File. Error: " & ex.Message, True)
             TDialog.Show(RM.GetString("SRSaveFailed") & ex.Message, RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Hand)
             Cursor = Cursors.Default
@@ -327,8 +329,8 @@ Public Class frmVE1
                         Else
                             celdata = rule.Item(kol - 1)
                         End If
-                        wordtable.Cell(index, kol).Range.Text = celdata
                     End If
+                    wordtable.Cell(index, kol).Range.Text = celdata
                 Next
                 index += 1
                 ' A row is added after every rule, so the trailing empty row is removed once all
@@ -422,10 +424,10 @@ Public Class frmVE1
     Private Sub AddRuleSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddRuleSet.Click
         Dim RM As New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmVE1).Assembly)
         Dim oldsize As Integer = Sumtable.GetLength(0)
-        ' The new rule set gets the highest existing table number plus one. Example: numbers 2, 3,
-        ' 5 give 6.
-        Dim tabnr As Integer = Sumtable(0, 0)
-        For i = 1 To Sumtable.GetLength(0) - 1
+        ' The new rule set gets the highest existing table number plus one, or 2 when there is
+        ' none (table 1 is the list of rule sets). Example: numbers 2, 3, 5 give 6.
+        Dim tabnr As Integer = 1
+        For i = 0 To Sumtable.GetLength(0) - 1
             If Sumtable(i, 0) > tabnr Then tabnr = Sumtable(i, 0)
         Next
 
