@@ -150,22 +150,34 @@ Public Class SearchTests
     <Fact>
     Public Sub Settings_pane_chooses_converts_and_edits_the_rule_file_as_docx_and_as_xml()
         Dim docx = RuleFile("rules4.docx", {"2|Spaces", "3|Names"}, {"0|0|0|0|  | |double space"}, {"False|True|True|True|Anna|Anne|name", "0|0|0|0|--|-|dash", "0|0|0|0|xx|yy|typo"})
-        Dim converted = "", loaded = 0
-        ' Chosen and stored first, so the editor finds the working XML made at exit.
+        ' The .xml of an earlier conversion, which the conversion below replaces.
+        RuleFile("rules4.xml", {"2|Old"}, {"0|0|0|0|a|b|old"})
+        Dim converted = "", chosen = "", loaded = 0
+        ' Chosen and stored first, so the editor finds the working XML made at exit; choosing again
+        ' and cancelling keeps it.
         Dim choose = Later(Sub(f)
                                DirectCast(f, SettingsDialog).lvOptions.Items(3).Selected = True
-                               DialogDriver.FindAll(Of UC_search)(f).First().btnVervang.PerformClick()
+                               Dim pane = DialogDriver.FindAll(Of UC_search)(f).First()
+                               pane.btnVervang.PerformClick()
+                               pane.btnVervang.PerformClick()
+                               chosen = pane.tbVervangDoc.Text
                                DialogDriver.Press(f, "btnExit")
                            End Sub)
-        Using New DialogDriver(choose, DialogDriver.FileName(docx))
+        Using New DialogDriver(choose, DialogDriver.FileName(docx), "Cancel", "OK")
             AddInFixture.Ribbon.btnHTMLSettings.PerformClick()
         End Using
+        Assert.Equal(docx, chosen)
         Dim settings = Later(Sub(f)
                                  DirectCast(f, SettingsDialog).lvOptions.Items(3).Selected = True
                                  Dim pane = DialogDriver.FindAll(Of UC_search)(f).First()
                                  pane.btnEditDoc.PerformClick()
-                                 pane.btnConvert.PerformClick()
-                                 converted = Dump(pane.tbVervangDoc.Text)
+                                 ' A failed conversion is shown by the assert below, and the test goes on.
+                                 Try
+                                     pane.btnConvert.PerformClick()
+                                     converted = Dump(pane.tbVervangDoc.Text)
+                                 Catch ex As Exception
+                                     converted = ex.Message
+                                 End Try
                                  pane.btnEditDoc.PerformClick()
                                  DialogDriver.Press(f, "btnExit")
                              End Sub)

@@ -51,9 +51,8 @@ Public Class UC_search
         myOpenFileDialog.InitialDirectory = "%USERPROFILE%\My Documents\"
         myOpenFileDialog.FilterIndex = 2
         myOpenFileDialog.CheckFileExists = True
-        myOpenFileDialog.ShowDialog(Me)
-        ' A cancelled dialog returns an empty FileName, which clears the box and locVervang; its
-        ' empty extension then triggers the not-allowed message below.
+        ' A cancelled dialog leaves the chosen file as it was.
+        If myOpenFileDialog.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
         tbVervangDoc.Text = myOpenFileDialog.FileName.ToString
         myOpenFileDialog.Dispose()
         ' Reads locVervang, which the TextChanged handler has already set to the chosen file by
@@ -228,10 +227,10 @@ Public Class UC_search
             VervangHash = ConfigOpt.GetString("CRC32hash")
             Call ProcessVervangDoc.CreateVervangXML(True)
             ' Same folder and name with a new extension, e.g. C:\rules\sr.docx becomes
-            ' C:\rules\sr.xml; setting the text also fires Element_Changed, which recomputes
-            ' CRC32hash and SRTimeStamp.
+            ' C:\rules\sr.xml, which an earlier conversion may have made; setting the text then
+            ' also fires Element_Changed, which recomputes CRC32hash and SRTimeStamp.
+            File.Copy(xmlSRFile, Path.ChangeExtension(tbVervangDoc.Text, ".xml"), True)
             tbVervangDoc.Text = Path.ChangeExtension(tbVervangDoc.Text, ".xml")
-            File.Copy(xmlSRFile, tbVervangDoc.Text)
             rbXML.Checked = True
             SRType = False
             ' Hashes the copied XML so the stored hash and timestamp describe the new file rather
