@@ -125,20 +125,27 @@ Public Class SearchTests
         Using New DialogDriver("btnExit")
             AddInFixture.Ribbon.btnHTMLSettings.PerformClick()
         End Using
-        ' The longer new version goes over the watched file in one write, so the watcher sees one change.
-        Dim bytes = IO.File.ReadAllBytes(RuleFile("rules3b.docx", {"2|Spaces", "3|Dashes"}, {"0|0|0|0|  | |double space"}, {"0|0|0|0|--|" & ChrW(&H2014) & "|dash"}))
-        Using fs As New FileStream(file, FileMode.Open)
-            fs.Write(bytes, 0, bytes.Length)
-        End Using
-        ' The detector rebuilds the working XML on a task; it is read without locking it.
-        Dim xml = "", limit = Now.AddSeconds(15)
-        While Not (xml.Contains("Dashes") AndAlso xml.TrimEnd().EndsWith("</SRRules>")) AndAlso Now < limit
-            Threading.Thread.Sleep(200)
-            If Not IO.File.Exists(Helper.xmlSRFile) Then Continue While
-            Using r As New StreamReader(New FileStream(Helper.xmlSRFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
-                xml = r.ReadToEnd()
+        ' Each longer new version goes over the watched file in one write, so the watcher sees one change;
+        ' the second comes a moment after the first.
+        Dim spaces = "0|0|0|0|  | |double space", dashes = "0|0|0|0|--|" & ChrW(&H2014) & "|dash"
+        Dim versions = {RuleFile("rules3b.docx", {"2|Spaces", "3|Dashes"}, {spaces}, {dashes}),
+                        RuleFile("rules3c.docx", {"2|Spaces", "3|Dashes", "4|Names"}, {spaces}, {dashes}, {"0|0|0|0|Anna|Anne|name"})}
+        For Each version In versions
+            Dim bytes = IO.File.ReadAllBytes(version), added = If(version = versions(0), "Dashes", "Names")
+            Using fs As New FileStream(file, FileMode.Open)
+                fs.Write(bytes, 0, bytes.Length)
             End Using
-        End While
+            ' The detector rebuilds the working XML on a task; it is read without locking it.
+            Dim xml = "", limit = Now.AddSeconds(15)
+            While Not (xml.Contains(added) AndAlso xml.TrimEnd().EndsWith("</SRRules>")) AndAlso Now < limit
+                Threading.Thread.Sleep(200)
+                If Not IO.File.Exists(Helper.xmlSRFile) Then Continue While
+                Using r As New StreamReader(New FileStream(Helper.xmlSRFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+                    xml = r.ReadToEnd()
+                End Using
+            End While
+            Assert.Contains(added, xml)
+        Next
         Helper.FillDropDownRibbonRuleset()
         Using New DialogDriver("Yes", "OK")
             AddInFixture.Ribbon.mnRulesets.Items.First(Function(b) b.Label = "Dashes").PerformClick()

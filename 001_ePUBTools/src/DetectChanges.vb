@@ -87,36 +87,41 @@ Public Class DetectChanges
             Sub()
                 Dim queuedChange As Change
 
-                Dim processingTime As DateTime = DateTime.UtcNow
+                ' The tasks take their turn: the dictionary is not thread-safe, and a rebuild waits
+                ' for the one before it to end.
+                SyncLock Changes
+                    Dim processingTime As DateTime = DateTime.UtcNow
 
-                If ChangesQueue.TryDequeue(queuedChange) Then
-                    ' Entries recorded more than five minutes ago are dropped first, so a path is
-                    ' ignored only within that window. Example: a change processed at 10:00 makes
-                    ' one at 10:03 ignored, while one at 10:06 is handled because 10:05 is earlier
-                    ' than 10:06.
-                    Dim oldChanges = (From pair In Changes
-                                      Where pair.Value.AddMinutes(5) < DateTime.UtcNow
-                                      Select pair.Key).ToArray()
+                    If ChangesQueue.TryDequeue(queuedChange) Then
+                        ' Entries whose file was written after their rebuild started are dropped
+                        ' first, so a path is ignored only until it is written again. Example: a
+                        ' save at 10:00 rebuilt from 10:00:01 makes the other notifications of
+                        ' that save ignored, while a save at 10:03 is handled.
+                        Dim oldChanges = (From pair In Changes
+                                          Where pair.Value < File.GetLastWriteTimeUtc(pair.Key)
+                                          Select pair.Key).ToArray()
 
-                    For Each key As String In oldChanges
-                        Changes.Remove(key)
-                    Next
+                        For Each key As String In oldChanges
+                            Changes.Remove(key)
+                        Next
 
-                    ' Only the first change to a path inside the window triggers a rebuild; the
-                    ' time stored is when this task started, not when the event was raised.
-                    If Not Changes.ContainsKey(queuedChange.FullPath) Then
-                        Changes.Add(queuedChange.FullPath, processingTime)
+                        ' Only the first change to a path after it was written triggers a rebuild;
+                        ' the time stored is when this task took its turn, not when the event was
+                        ' raised.
+                        If Not Changes.ContainsKey(queuedChange.FullPath) Then
+                            Changes.Add(queuedChange.FullPath, processingTime)
 
-                        Select Case queuedChange.ChangeType
-                            Case IO.WatcherChangeTypes.Changed
-                                ChangeDetected(queuedChange.FullPath)
-                            Case IO.WatcherChangeTypes.All
-                                Exit Select
-                            Case Else
-                                Throw New ArgumentOutOfRangeException()
-                        End Select
+                            Select Case queuedChange.ChangeType
+                                Case IO.WatcherChangeTypes.Changed
+                                    ChangeDetected(queuedChange.FullPath)
+                                Case IO.WatcherChangeTypes.All
+                                    Exit Select
+                                Case Else
+                                    Throw New ArgumentOutOfRangeException()
+                            End Select
+                        End If
                     End If
-                End If
+                End SyncLock
             End Sub
         )
     End Sub
