@@ -125,20 +125,27 @@ Public Class SearchTests
         Using New DialogDriver("btnExit")
             AddInFixture.Ribbon.btnHTMLSettings.PerformClick()
         End Using
-        ' The longer new version goes over the watched file in one write, so the watcher sees one change.
-        Dim bytes = IO.File.ReadAllBytes(RuleFile("rules3b.docx", {"2|Spaces", "3|Dashes"}, {"0|0|0|0|  | |double space"}, {"0|0|0|0|--|" & ChrW(&H2014) & "|dash"}))
-        Using fs As New FileStream(file, FileMode.Open)
-            fs.Write(bytes, 0, bytes.Length)
-        End Using
-        ' The detector rebuilds the working XML on a task; it is read without locking it.
-        Dim xml = "", limit = Now.AddSeconds(15)
-        While Not (xml.Contains("Dashes") AndAlso xml.TrimEnd().EndsWith("</SRRules>")) AndAlso Now < limit
-            Threading.Thread.Sleep(200)
-            If Not IO.File.Exists(Helper.xmlSRFile) Then Continue While
-            Using r As New StreamReader(New FileStream(Helper.xmlSRFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
-                xml = r.ReadToEnd()
+        ' Each longer new version goes over the watched file in one write, so the watcher sees one change;
+        ' the second comes a moment after the first.
+        Dim spaces = "0|0|0|0|  | |double space", dashes = "0|0|0|0|--|" & ChrW(&H2014) & "|dash"
+        Dim versions = {RuleFile("rules3b.docx", {"2|Spaces", "3|Dashes"}, {spaces}, {dashes}),
+                        RuleFile("rules3c.docx", {"2|Spaces", "3|Dashes", "4|Names"}, {spaces}, {dashes}, {"0|0|0|0|Anna|Anne|name"})}
+        For Each version In versions
+            Dim bytes = IO.File.ReadAllBytes(version), added = If(version = versions(0), "Dashes", "Names")
+            Using fs As New FileStream(file, FileMode.Open)
+                fs.Write(bytes, 0, bytes.Length)
             End Using
-        End While
+            ' The detector rebuilds the working XML on a task; it is read without locking it.
+            Dim xml = "", limit = Now.AddSeconds(15)
+            While Not (xml.Contains(added) AndAlso xml.TrimEnd().EndsWith("</SRRules>")) AndAlso Now < limit
+                Threading.Thread.Sleep(200)
+                If Not IO.File.Exists(Helper.xmlSRFile) Then Continue While
+                Using r As New StreamReader(New FileStream(Helper.xmlSRFile, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+                    xml = r.ReadToEnd()
+                End Using
+            End While
+            Assert.Contains(added, xml)
+        Next
         Helper.FillDropDownRibbonRuleset()
         Using New DialogDriver("Yes", "OK")
             AddInFixture.Ribbon.mnRulesets.Items.First(Function(b) b.Label = "Dashes").PerformClick()
@@ -150,22 +157,34 @@ Public Class SearchTests
     <Fact>
     Public Sub Settings_pane_chooses_converts_and_edits_the_rule_file_as_docx_and_as_xml()
         Dim docx = RuleFile("rules4.docx", {"2|Spaces", "3|Names"}, {"0|0|0|0|  | |double space"}, {"False|True|True|True|Anna|Anne|name", "0|0|0|0|--|-|dash", "0|0|0|0|xx|yy|typo"})
-        Dim converted = "", loaded = 0
-        ' Chosen and stored first, so the editor finds the working XML made at exit.
+        ' The .xml of an earlier conversion, which the conversion below replaces.
+        RuleFile("rules4.xml", {"2|Old"}, {"0|0|0|0|a|b|old"})
+        Dim converted = "", chosen = "", loaded = 0
+        ' Chosen and stored first, so the editor finds the working XML made at exit; choosing again
+        ' and cancelling keeps it.
         Dim choose = Later(Sub(f)
                                DirectCast(f, SettingsDialog).lvOptions.Items(3).Selected = True
-                               DialogDriver.FindAll(Of UC_search)(f).First().btnVervang.PerformClick()
+                               Dim pane = DialogDriver.FindAll(Of UC_search)(f).First()
+                               pane.btnVervang.PerformClick()
+                               pane.btnVervang.PerformClick()
+                               chosen = pane.tbVervangDoc.Text
                                DialogDriver.Press(f, "btnExit")
                            End Sub)
-        Using New DialogDriver(choose, DialogDriver.FileName(docx))
+        Using New DialogDriver(choose, DialogDriver.FileName(docx), "Cancel", "OK")
             AddInFixture.Ribbon.btnHTMLSettings.PerformClick()
         End Using
+        Assert.Equal(docx, chosen)
         Dim settings = Later(Sub(f)
                                  DirectCast(f, SettingsDialog).lvOptions.Items(3).Selected = True
                                  Dim pane = DialogDriver.FindAll(Of UC_search)(f).First()
                                  pane.btnEditDoc.PerformClick()
-                                 pane.btnConvert.PerformClick()
-                                 converted = Dump(pane.tbVervangDoc.Text)
+                                 ' A failed conversion is shown by the assert below, and the test goes on.
+                                 Try
+                                     pane.btnConvert.PerformClick()
+                                     converted = Dump(pane.tbVervangDoc.Text)
+                                 Catch ex As Exception
+                                     converted = ex.Message
+                                 End Try
                                  pane.btnEditDoc.PerformClick()
                                  DialogDriver.Press(f, "btnExit")
                              End Sub)
@@ -265,6 +284,13 @@ Public Class SearchTests
     ' settings unsaved (the pane's rule file type stays as the other tests chose it).
     Private Shared Sub EditRules(file As String, work As Action(Of frmVE1), ParamArray answers As Object())
         Chosen(file)
+        ' The editor first builds the working XML of a rule file new to it and says so (OK). A .docx is
+        ' built here instead: the driver would take the editor, shown while it reads one, for that message.
+        Dim built As Object() = {"OK"}
+        If file.EndsWith(".docx") Then
+            ProcessVervangDoc.CreateVervangXML()
+            built = {}
+        End If
         Dim settings = Later(Sub(f)
                                  DirectCast(f, SettingsDialog).lvOptions.Items(3).Selected = True
                                  DialogDriver.FindAll(Of UC_search)(f).First().btnEditDoc.PerformClick()
@@ -281,7 +307,7 @@ Public Class SearchTests
                                  f.Close()
                              End Try
                          End Sub)
-        Using New DialogDriver({settings, "OK", edit}.Concat(answers).ToArray())
+        Using New DialogDriver(New Object() {settings}.Concat(built).Concat({edit}).Concat(answers).ToArray())
             AddInFixture.Ribbon.btnHTMLSettings.PerformClick()
         End Using
         If failure IsNot Nothing Then Throw failure
@@ -350,6 +376,56 @@ Public Class SearchTests
                         End Sub)
         Assert.Equal("B|C|A", shown)
         Assert.StartsWith("TabelVolgorde=3|B,4|C,2|A;", Dump(file))
+    End Sub
+
+    ' Saved to a .docx: a rule typed with no replacement in place of the first rule leaves no old text in
+    ' its cells. A save that fails (no rule set left, or the file gone) leaves the .docx as it was and
+    ' Word closed; a set can then still be added.
+    <Fact>
+    Public Sub Rule_editor_saves_an_empty_cell_to_a_docx_and_a_failed_save_leaves_the_docx_alone()
+        Dim file = RuleFile("rules10.docx", {"2|Names", "3|Typos"}, {"0|0|0|0|Anna|Anne|name"}, {"0|0|0|0|teh|the|teh"})
+        EditRules(file, Sub(editor)
+                            Dim grid = editor.dgvRules
+                            editor.lbRulesets.SelectedIndex = 0
+                            editor.btnRuleSetLoad.PerformClick()
+                            grid.ClearSelection()
+                            grid.Rows(0).Selected = True
+                            editor.btnDelRows.PerformClick()
+                            grid.CurrentCell = grid(4, 0)
+                            grid.BeginEdit(True)
+                            grid.EditingControl.Text = "zz"
+                            grid.CurrentCell = grid(6, 0)
+                            Application.DoEvents()
+                            editor.btnSave.PerformClick()
+                        End Sub)
+        Chosen(file)
+        ProcessVervangDoc.CreateVervangXML()
+        Assert.Equal("TabelVolgorde=2|Names,3|Typos;Rules2=0|0|0|0|zz|| ;Rules3=0|0|0|0|teh|the|teh", Dump(Helper.xmlSRFile))
+        file = RuleFile("rules11.docx", {"2|Names", "3|Typos"}, {"0|0|0|0|Anna|Anne|name"}, {"0|0|0|0|teh|the|teh"})
+        Dim before = IO.File.ReadAllBytes(file), shown = ""
+        Dim newSet As Action(Of Form) = Sub(f)
+                                            DialogDriver.FindAll(Of TextBox)(f).First().Text = "Extra"
+                                            DialogDriver.Press(f, "OK")
+                                        End Sub
+        EditRules(file, Sub(editor)
+                            editor.lbRulesets.SelectedIndex = 0
+                            editor.btnDelRuleSet.PerformClick()
+                            editor.lbRulesets.SelectedIndex = 0
+                            editor.btnDelRuleSet.PerformClick()
+                            editor.btnSave.PerformClick()
+                            editor.btnAddRuleSet.PerformClick()
+                            shown = String.Join("|", editor.lbRulesets.Items.Cast(Of String))
+                            editor.btnCancel.PerformClick()
+                        End Sub, "Yes", "Yes", "OK", newSet)
+        Assert.Equal("Extra", shown)
+        Assert.Equal(before, IO.File.ReadAllBytes(file))
+        file = RuleFile("rules12.docx", {"2|Names"}, {"0|0|0|0|Anna|Anne|name"})
+        EditRules(file, Sub(editor)
+                            IO.File.Delete(file)
+                            editor.btnSave.PerformClick()
+                            editor.btnCancel.PerformClick()
+                        End Sub, "OK")
+        Assert.False(IO.File.Exists(file))
     End Sub
 
     <Fact>
