@@ -226,6 +226,10 @@ Public Class SearchTests
                                  pane.lbMarkFiles.SelectedIndex = pane.lbMarkFiles.Items.Count - 1
                                  pane.btnRemove.PerformClick()
                                  pane.lbMarkFiles.SelectedIndex = pane.lbMarkFiles.Items.Count - 1
+                                 ' While the working copy is locked, the editor says that the copy failed and closes.
+                                 Using New FileStream(Helper.xmlMarkFile, FileMode.OpenOrCreate, FileAccess.Read, FileShare.None)
+                                     pane.btnEditDoc.PerformClick()
+                                 End Using
                                  pane.btnEditDoc.PerformClick()
                                  DialogDriver.Press(f, "btnExit")
                              End Sub)
@@ -237,9 +241,13 @@ Public Class SearchTests
                              editor.btnSave.PerformClick()
                          End Sub)
         ' The invalid file is refused; the file added twice is removed once.
-        Using New DialogDriver(settings, DialogDriver.FileName(marks), DialogDriver.FileName(bad), "OK", DialogDriver.FileName(marks), edit)
+        Using d As New DialogDriver(settings, DialogDriver.FileName(marks), DialogDriver.FileName(bad), "OK", DialogDriver.FileName(marks), "OK", edit)
             AddInFixture.Ribbon.btnHTMLSettings.PerformClick()
+            Assert.Contains("Copying the mark file failed", d.Seen(5))
         End Using
+        ' Settings saved on exit keep the hash of the mark file as the editor saved it.
+        ConfigOpt.Initialize(Helper.cfgFileName)
+        Assert.Equal(Global.Dordara.TorviZo.Encryption.CRC32_hash(marks), ConfigOpt.GetString("CRC32hashMark"))
         Helper.FillDropDownRibbonMark()
         Assert.Equal(1, AddInFixture.Ribbon.mnMark.Items.Count)
         AddInFixture.OpenDocument("hij zag Jan, jan en hijzelf zz.")

@@ -59,13 +59,14 @@ Public Class frmME1
             Dim counter As Integer = 0
             ' Both files must be free. The wait is 10 tries of 100 ms, so saving gives up after
             ' about 1 second.
-            Do While FileInUse(xmlSRFile) Or FileInUse(_filename)
+            Do While FileInUse(xmlMarkFile) Or FileInUse(_filename)
                 If counter < 10 Then
                     Threading.Thread.Sleep(100)
                     counter = counter + 1
                 Else
                     LogAppEvent("Saving mark file failed. File is locked, even after 1 second. Please try again later or release lock.")
                     TDialog.TDialog.Show(RM.GetString("MarkSaveFailed") & "file is locked. Try again later or release lock.", RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    Me.Cursor = Cursors.Default
                     Exit Sub
                 End If
             Loop
@@ -74,8 +75,10 @@ Public Class frmME1
             ' stored hash matches what was just saved.
             TempMarkRules.WriteXml(_filename)
             TempMarkRules.WriteXml(xmlMarkFile)
-            'update CRC32-hash in config-file
-            ConfigOpt.SetString("CRC32hashMark", Encryption.CRC32_hash(_filename))
+            'update CRC32-hash in config-file, and in the settings that Settings saves on exit
+            SettingsDialog.CRC32hashMark = Encryption.CRC32_hash(_filename)
+            ConfigOpt.SetString("CRC32hashMark", SettingsDialog.CRC32hashMark)
+            ConfigOpt.Store()
             LogAppEvent("Created XML Mark Rule file successfully")
         Catch ex As Exception
             LogAppEvent("Error writing MarkFile. Error: " & ex.Message)
@@ -206,7 +209,7 @@ Public Class frmME1
                 Logging.LogAppEvent("Error copying mark file. Message: " & ex.Message)
                 TDialog.TDialog.Show(RM.GetString("CopyError") & ex.Message, RM.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Me.Close()
-                Me.Dispose()
+                Exit Sub
             End Try
         End If
 
