@@ -103,6 +103,18 @@ Public Class HtmlTests
         Assert.True(AddInFixture.Ribbon.btnEPUB.Enabled)
     End Sub
 
+    ' A document of headings alone has no paragraph for the cleaning steps to work on.
+    <Fact>
+    Public Sub Convert_to_HTML_writes_a_document_of_headings_only()
+        AddInFixture.CloseAll()
+        Dim file = SaveDocx(P("Heading1", "Chapter One") & P("Heading1", "Chapter Two"))
+        AddInFixture.App.Documents.Open(file)
+        Using New DialogDriver("OK")
+            AddInFixture.Ribbon.btnExport.PerformClick()
+        End Using
+        Assert.Contains("<h1>Chapter One</h1>", IO.File.ReadAllText(Path.ChangeExtension(file, ".html")))
+    End Sub
+
     ' Picks the folder in the folder dialog, as a user would, through My Computer from the root.
     Private Shared Sub ChooseFolder(f As Form, folder As String)
         Dim tree = DialogDriver.FindAll(Of TreeView)(f)(0)

@@ -154,6 +154,9 @@ Namespace Dordara.Helpers
 			Dim nodes As HtmlNodeCollection = rootnode.SelectNodes("//p")
 			Dim ClearStyle As Boolean = False
 			Dim IsNote As Boolean = False
+			If nodes Is Nothing Then
+				Return rootnode.InnerHtml
+			End If
 
 			For Each List As HtmlNode In nodes
 
@@ -710,7 +713,7 @@ Namespace Dordara.Helpers
 				Return String.Empty
 			End If
 			Dim rootnode As HtmlNode = html.DocumentNode
-			rootnode.SelectSingleNode("//style").Remove()
+			If Not rootnode.SelectSingleNode("//style") Is Nothing Then rootnode.SelectSingleNode("//style").Remove()
 			Dim destroystyle As Boolean = False
 
 			Return rootnode.InnerHtml
@@ -725,6 +728,9 @@ Namespace Dordara.Helpers
 			End If
 			Dim rootnode As HtmlNode = html.DocumentNode
 			Dim nodes As HtmlAgilityPack.HtmlNodeCollection = rootnode.SelectNodes("//p")
+			If nodes Is Nothing Then
+				Return rootnode.InnerHtml
+			End If
 
 			''create this to do all the other clean up stuff on a para
 			For Each paragraph As HtmlNode In nodes
@@ -761,7 +767,9 @@ Namespace Dordara.Helpers
 			If node.NodeType = HtmlNodeType.Element Then
 				If Not whitelist.Contains(node.Name) Then
 					If node.Name <> "head" Then
-						node.ParentNode.AppendChildren(node.ChildNodes)
+						For i As Integer = node.ChildNodes.Count - 1 To 0 Step -1
+							node.ParentNode.InsertAfter(node.ChildNodes(i), node)
+						Next
 					End If
 					node.ParentNode.RemoveChild(node)
 				End If
