@@ -8,21 +8,22 @@ Public Class ImportTests
     Public Sub New(fixture As AddInFixture)
     End Sub
 
-    ' An ePUB of the OPF version given: three chapters (the spine puts ch3's file last although the
-    ' manifest lists it first) sharing a stylesheet, a picture, and a note link from ch1 into ch3.
+    ' An ePUB of the OPF version given: three chapters in numbered files beside the OPF, one name the end of
+    ' another (the spine puts 12's file last although the manifest lists it first), sharing a stylesheet, a
+    ' picture, and a note link from 1 into 12.
     Private Shared Function MakeEpub(version As String) As String
         Dim file = Path.Combine(AddInFixture.Home, "Book" & version.Replace(".", "") & ".epub")
         Dim page = "<?xml version=""1.0"" encoding=""utf-8""?><html xmlns=""http://www.w3.org/1999/xhtml""><head><title>t</title><link href=""../Styles/style.css"" rel=""stylesheet"" type=""text/css""/></head><body>{0}</body></html>"
         Dim parts As New Dictionary(Of String, String) From {
             {"mimetype", "application/epub+zip"},
-            {"OEBPS/content.opf", "<?xml version=""1.0""?><package xmlns=""http://www.idpf.org/2007/opf"" version=""" & version & """><metadata xmlns:dc=""http://purl.org/dc/elements/1.1/"" xmlns:opf=""http://www.idpf.org/2007/opf"">" &
+            {"OEBPS/Text/content.opf", "<?xml version=""1.0""?><package xmlns=""http://www.idpf.org/2007/opf"" version=""" & version & """><metadata xmlns:dc=""http://purl.org/dc/elements/1.1/"" xmlns:opf=""http://www.idpf.org/2007/opf"">" &
                 "<dc:title>The Book</dc:title><dc:creator opf:role=""aut"">Ann Writer</dc:creator><dc:description>A short book.</dc:description><dc:subject>Fiction</dc:subject></metadata><manifest>" &
-                "<item id=""c3"" href=""Text/ch3.xhtml"" media-type=""application/xhtml+xml""/><item id=""c1"" href=""Text/ch1.xhtml"" media-type=""application/xhtml+xml""/><item id=""c2"" href=""Text/ch2.xhtml"" media-type=""application/xhtml+xml""/>" &
+                "<item id=""c3"" href=""12.xhtml"" media-type=""application/xhtml+xml""/><item id=""c1"" href=""1.xhtml"" media-type=""application/xhtml+xml""/><item id=""c2"" href=""2.xhtml"" media-type=""application/xhtml+xml""/>" &
                 "</manifest><spine><itemref idref=""c1""/><itemref idref=""c2""/><itemref idref=""c3""/></spine></package>"},
             {"OEBPS/Styles/style.css", ".it { font-style: italic }" & vbLf & "h1 {text-align: center}"},
-            {"OEBPS/Text/ch1.xhtml", String.Format(page, "<h1>One</h1><p>He was <span class=""it"">very</span> tired.<a href=""../Text/ch3.xhtml#n1"">1</a></p>")},
-            {"OEBPS/Text/ch2.xhtml", String.Format(page, "<h1>Two</h1><p class=""it"">A slanted line.</p><p><img src=""../Images/pic.png"" alt=""""/></p>")},
-            {"OEBPS/Text/ch3.xhtml", String.Format(page, "<h1>Notes</h1><p id=""n1"">The note.</p>")}}
+            {"OEBPS/Text/1.xhtml", String.Format(page, "<h1>One</h1><p>He was <span class=""it"">very</span> tired.<a href=""../Text/12.xhtml#n1"">1</a></p>")},
+            {"OEBPS/Text/2.xhtml", String.Format(page, "<h1>Two</h1><p class=""it"">A slanted line.</p><p><img src=""../Images/pic.png"" alt=""""/></p>")},
+            {"OEBPS/Text/12.xhtml", String.Format(page, "<h1>Notes</h1><p id=""n1"">The note.</p>")}}
         Dim zip = ZipStorer.Create(file, "")
         For Each kv In parts
             zip.AddStream(ZipStorer.Compression.Store, kv.Key, New MemoryStream(Text.Encoding.UTF8.GetBytes(kv.Value)), Date.Now, "")

@@ -303,9 +303,10 @@ Partial Module OpenePUB
         For Each relhtmlpath As String In html_files
             For Each absfilepath As String In filelist
                 Dim normalizedrelpath As String = Uri.UnescapeDataString(relhtmlpath)
-                ' Matches by substring of the unescaped href. Every matching file is queued for
-                ' import, and the last match is the file processed below.
-                If absfilepath.Contains(normalizedrelpath) Then
+                ' Matches the unescaped href against the end of the path after a separator, so
+                ' "1.xhtml" does not match "11.xhtml". Every matching file is queued for import,
+                ' and the last match is the file processed below.
+                If absfilepath.Replace("\", "/").EndsWith("/" & normalizedrelpath) Then
                     opffile = absfilepath
                     html_locs.Add(absfilepath)
                     ' The chapter's full path becomes the base URI that convert_links resolves
