@@ -9,7 +9,6 @@ Module markeren
 
     Public Sub ExecuteMark(ByVal Bestandsnaam As String)
         Dim XMLrm As New ResourceManager("ePUBTools.stringcol", GetType(frmVM4).Assembly)
-        MarkRunning = True
         Counter = 0
         If Bestandsnaam = "" Then
             TDialog.TDialog.Show(XMLrm.GetString("markdoc"), XMLrm.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -26,6 +25,7 @@ Module markeren
             TDialog.TDialog.Show(XMLrm.GetString("NoValidate") & vbNewLine & Validate_XML.ValidateMark(Bestandsnaam), XMLrm.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
+        MarkRunning = True
 
         ' The rules are read from this copy, not from Bestandsnaam, so the copy must come
         ' before readMarkXML and replaces any earlier copy.

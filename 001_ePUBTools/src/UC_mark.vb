@@ -75,7 +75,7 @@ Public Class UC_mark
         With odlg
             .Filter = "XML File|*.xml"
             .Title = RM.GetString("SelMark")
-            .InitialDirectory = "%USERPROFILE%\My Documents\"
+            .InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
             .FilterIndex = 2
             .CheckFileExists = True
         End With
