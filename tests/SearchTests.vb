@@ -80,15 +80,25 @@ Public Class SearchTests
         Return Sub(f) f.BeginInvoke(work, f)
     End Function
 
+    ' The prompt saved at a position off the screen opens inside the screen's working area.
     <Fact>
     Public Sub SearchReplace_runs_the_rule_sets_of_a_docx_and_asks_for_the_rules_that_ask()
         Chosen(RuleFile("rules1.docx", {"2|Spaces", "3|Names"}, {"0|0|0|0|  | |double space"}, {"0|1|1|1|Anna|Anne|name"}))
+        ConfigOpt.SetString("VM4x", "3000")
+        ConfigOpt.SetString("VM4y", "2500")
+        ConfigOpt.Store()
         AddInFixture.OpenDocument("Anna  met Anna  en Anna en Anna.")
-        Using d As New DialogDriver("OK", "Yes", "Yes", "Yes", "btnVM4_ja", "btnVM4_break", "btnBack", "btnVM4_nee", "btnVM4_volgende", "OK")
+        Dim shown As Drawing.Rectangle
+        Dim yes As Action(Of Form) = Sub(f)
+                                         shown = f.Bounds
+                                         DialogDriver.Press(f, "btnVM4_ja")
+                                     End Sub
+        Using d As New DialogDriver("OK", "Yes", "Yes", "Yes", yes, "btnVM4_break", "btnBack", "btnVM4_nee", "btnVM4_volgende", "OK")
             d.Modeless.Add("frmVM4a")
             AddInFixture.Ribbon.btnZoekVervang.PerformClick()
         End Using
         Assert.Equal("Anne met Anna en Anna en Anna.", Text())
+        Assert.True(Screen.PrimaryScreen.WorkingArea.Contains(shown), shown.ToString())
         AddInFixture.CloseAll()
     End Sub
 

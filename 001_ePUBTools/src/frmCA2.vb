@@ -65,7 +65,7 @@ Public Class frmCA2
         Dim resxMan As New ResourceManager("ePUBTools.stringcol", GetType(frmVM4).Assembly)
         Dim Screen As System.Drawing.Rectangle = Windows.Forms.Screen.FromControl(Me).WorkingArea
         ConfigOpt.Initialize(Helper.cfgFileName)
-        Me.Location = New Point(ConfigOpt.GetInteger("CA2x"), ConfigOpt.GetInteger("CA2y"))
+        Me.Location = New Point(Math.Max(Screen.Left, Math.Min(ConfigOpt.GetInteger("CA2x"), Screen.Right - Me.Width)), Math.Max(Screen.Top, Math.Min(ConfigOpt.GetInteger("CA2y"), Screen.Bottom - Me.Height)))
 
         LabelIcon.Image = SystemIcons.Question.ToBitmap()
 

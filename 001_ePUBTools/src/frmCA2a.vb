@@ -29,8 +29,8 @@ Public Class frmCA2a
         ' Reloads the config so the CA2ax and CA2ay position is read as currently saved.
         ConfigOpt.Initialize(cfgFileName)
         'Set place
-        Me.Location = New System.Drawing.Point(ConfigOpt.GetInteger("CA2ax"),
-                                                ConfigOpt.GetInteger("CA2ay"))
+        Me.Location = New System.Drawing.Point(Math.Max(screen1.Left, Math.Min(ConfigOpt.GetInteger("CA2ax"), screen1.Right - Me.Width)),
+                                                Math.Max(screen1.Top, Math.Min(ConfigOpt.GetInteger("CA2ay"), screen1.Bottom - Me.Height)))
         'set fields and text at right places:
         Me.LabelIcon.Image = Drawing.SystemIcons.Warning.ToBitmap()
         Me.lblTitle.Text = rm.GetString("Caution")

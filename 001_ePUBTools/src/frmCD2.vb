@@ -71,8 +71,8 @@ Public Class frmCD2
         _Rect = Screen.FromControl(Me).WorkingArea
 
         ConfigOpt.Initialize(Helper.cfgFileName)
-        ' The dialog reopens where the saved settings put it.
-        Me.Location = New Point(ConfigOpt.GetInteger("CD2x"), ConfigOpt.GetInteger("CD2y"))
+        ' The dialog reopens where the saved settings put it, kept inside the working area.
+        Me.Location = New Point(Math.Max(_Rect.Left, Math.Min(ConfigOpt.GetInteger("CD2x"), _Rect.Right - Me.Width)), Math.Max(_Rect.Top, Math.Min(ConfigOpt.GetInteger("CD2y"), _Rect.Bottom - Me.Height)))
 
 
         LabelIcon.Image = System.Drawing.SystemIcons.Question.ToBitmap

@@ -56,7 +56,7 @@ Public Class frmCD2a
 
         ConfigOpt.Initialize(cfgFileName)
         ' Restores the position saved in the configuration.
-        Me.Location = New Point(ConfigOpt.GetInteger("CD2ax"), ConfigOpt.GetInteger("CD2ay"))
+        Me.Location = New Point(Math.Max(bounds.Left, Math.Min(ConfigOpt.GetInteger("CD2ax"), bounds.Right - Me.Width)), Math.Max(bounds.Top, Math.Min(ConfigOpt.GetInteger("CD2ay"), bounds.Bottom - Me.Height)))
 
         Me.LabelIcon.Image = System.Drawing.SystemIcons.Warning.ToBitmap
         Me.lblTitle.Text = theManager.GetString("Caution")

@@ -93,7 +93,7 @@ Public Class frmCSC
 
         ' Retrieve position from config to restore position window
         ConfigOpt.Initialize(Helper.cfgFileName)
-        Me.Location = New Point(ConfigOpt.GetInteger("CSCx"), ConfigOpt.GetInteger("CSCy"))
+        Me.Location = New Point(Math.Max(screenArea.Left, Math.Min(ConfigOpt.GetInteger("CSCx"), screenArea.Right - Me.Width)), Math.Max(screenArea.Top, Math.Min(ConfigOpt.GetInteger("CSCy"), screenArea.Bottom - Me.Height)))
 
         LabelIcon.Image = SystemIcons.Question.ToBitmap
 

@@ -24,8 +24,8 @@ Public Class frmCSCa
         Dim r As Rectangle = Screen.FromControl(Me).WorkingArea
 
         ConfigOpt.Initialize(Helper.cfgFileName)
-        ' Reopens at the position saved under CSCax and CSCay, not at a computed or centred spot.
-        Me.Location = New Point(ConfigOpt.GetInteger("CSCax"), ConfigOpt.GetInteger("CSCay"))
+        ' Reopens at the position saved under CSCax and CSCay, kept inside the working area.
+        Me.Location = New Point(Math.Max(r.Left, Math.Min(ConfigOpt.GetInteger("CSCax"), r.Right - Me.Width)), Math.Max(r.Top, Math.Min(ConfigOpt.GetInteger("CSCay"), r.Bottom - Me.Height)))
 
         LabelIcon.Image = SystemIcons.Warning.ToBitmap()
 

@@ -129,8 +129,8 @@ Public Class frmCSS
         Dim scrnSize As Rectangle = Screen.FromControl(Me).WorkingArea
 
         ConfigOpt.Initialize(ePUBTools.Helper.cfgFileName)
-        ' The position is taken straight from the saved CSSx and CSSy settings.
-        Me.Location = New Point(ConfigOpt.GetInteger("CSSx"), ConfigOpt.GetInteger("CSSy"))
+        ' The position is taken from the saved CSSx and CSSy settings, kept inside the working area.
+        Me.Location = New Point(Math.Max(scrnSize.Left, Math.Min(ConfigOpt.GetInteger("CSSx"), scrnSize.Right - Me.Width)), Math.Max(scrnSize.Top, Math.Min(ConfigOpt.GetInteger("CSSy"), scrnSize.Bottom - Me.Height)))
         LabelIcon.Image = System.Drawing.SystemIcons.Question.ToBitmap()
         ' These localized strings replace the designer captions.
         btnCSS_break.Text = ensStrings.GetString("btnPause")

@@ -25,7 +25,7 @@ Public Class frmCSSa
 
         ConfigOpt.Initialize(cfgFileName)
 
-        Location = New Point(ConfigOpt.GetInteger("CSSax"), ConfigOpt.GetInteger("CSSay"))
+        Location = New Point(Math.Max(screenRect.Left, Math.Min(ConfigOpt.GetInteger("CSSax"), screenRect.Right - Me.Width)), Math.Max(screenRect.Top, Math.Min(ConfigOpt.GetInteger("CSSay"), screenRect.Bottom - Me.Height)))
 
         LabelIcon.Image = SystemIcons.Warning.ToBitmap()
         lblTitle.Text = rm.GetString("Caution")

@@ -61,7 +61,7 @@ Public Class frmLT1
 
         Dim scrn As Rectangle = Screen.FromControl(Me).WorkingArea
         ConfigOpt.Initialize(Helper.cfgFileName)
-        Me.Location = New System.Drawing.Point(ConfigOpt.GetInteger("LT1x"), ConfigOpt.GetInteger("LT1y"))
+        Me.Location = New System.Drawing.Point(Math.Max(scrn.Left, Math.Min(ConfigOpt.GetInteger("LT1x"), scrn.Right - Me.Width)), Math.Max(scrn.Top, Math.Min(ConfigOpt.GetInteger("LT1y"), scrn.Bottom - Me.Height)))
         lblExpContent.Text = resources.GetString("ListorText")
         LabelIcon.Image = System.Drawing.SystemIcons.Question.ToBitmap()
         BtnYes.Text = resources.GetString("btnYes")

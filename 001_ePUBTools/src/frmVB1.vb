@@ -23,7 +23,7 @@ Public Class frmVB1
         Dim workingArea As Rectangle = Screen.FromControl(Me).WorkingArea
 
         ConfigOpt.Initialize(cfgFileName)
-        Me.Location = New Point(ConfigOpt.GetInteger("VB1x"), ConfigOpt.GetInteger("VB1y"))
+        Me.Location = New Point(Math.Max(workingArea.Left, Math.Min(ConfigOpt.GetInteger("VB1x"), workingArea.Right - Me.Width)), Math.Max(workingArea.Top, Math.Min(ConfigOpt.GetInteger("VB1y"), workingArea.Bottom - Me.Height)))
         LabelIcon.Image = System.Drawing.SystemIcons.Warning.ToBitmap
         lblTitle.Text = stringcol.GetString("Caution")
         lblContent.Text = stringcol.GetString("FrameText")

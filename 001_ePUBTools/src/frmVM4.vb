@@ -136,8 +136,8 @@ Public Class frmVM4
         Dim scr As Rectangle = Screen.FromControl(Me).WorkingArea
 
         ConfigOpt.Initialize(Helper.cfgFileName)
-        ' The position comes only from the saved VM4x and VM4y settings.
-        Me.Location = New Drawing.Point(ConfigOpt.GetInteger("VM4x"), ConfigOpt.GetInteger("VM4y"))
+        ' The position comes from the saved VM4x and VM4y settings, kept inside the working area.
+        Me.Location = New Drawing.Point(Math.Max(scr.Left, Math.Min(ConfigOpt.GetInteger("VM4x"), scr.Right - Me.Width)), Math.Max(scr.Top, Math.Min(ConfigOpt.GetInteger("VM4y"), scr.Bottom - Me.Height)))
 
         Me.LabelIcon.Image = Drawing.SystemIcons.Question.ToBitmap
         btnVM4_break.Text = locMan.GetString("btnPause")
