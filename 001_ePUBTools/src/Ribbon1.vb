@@ -36,6 +36,7 @@ Partial Public Class Ribbon1
         If Not canuse Then
             LogAppEvent("Settings Base Application Directory failed. Exiting add-in.", False)
             Dispose()
+            Exit Sub
         End If
         ' Same path with the extension replaced, for example app.log becomes app.old.
         Dim oldlog As String = ChangeExtension(LogFile, ".old")
@@ -405,7 +406,7 @@ Partial Public Class Ribbon1
         appver = appver.Substring(0, appver.Length - 2)
         Dim match As Boolean = False
         ' Only the path is derived from the temp name. The download writes the .txt file, which is
-        ' deleted after reading.
+        ' deleted after reading, together with the empty .tmp file GetTempFileName made.
         Dim webfile As String = ChangeExtension(System.IO.Path.GetTempFileName, ".txt")
         My.Computer.Network.DownloadFile("http://www.updates.example/ePUBTools_version.txt", webfile)
         Dim rm As New ResourceManager("ePUBTools.stringcol", GetType(frmCE1).Assembly)
@@ -428,6 +429,7 @@ Partial Public Class Ribbon1
             MsgBox(rm.GetString("nonewversion"))
         End If
         My.Computer.FileSystem.DeleteFile(webfile)
+        File.Delete(ChangeExtension(webfile, ".tmp"))
     End Sub
 
     Private Sub btnTogQuotes_Click_1(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnTogQuotes.Click

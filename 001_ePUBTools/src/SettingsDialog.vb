@@ -820,7 +820,8 @@ Public Class SettingsDialog
             Case Else
         End Select
 
-        ' Only one option page is in the panel at a time.
+        ' Only one option page is in the panel at a time; the page it replaces is disposed.
+        If SettingPanel.Controls.Count > 0 AndAlso SettingPanel.Controls(0) IsNot ctrlSetting Then SettingPanel.Controls(0).Dispose()
         SettingPanel.Controls.Clear()
         SettingPanel.Controls.Add(ctrlSetting)
 

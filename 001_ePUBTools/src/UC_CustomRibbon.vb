@@ -183,9 +183,8 @@ Public Class UC_CustomRibbon
             ' DoDragDrop blocks until the drop ends. Its result is All only when one of the two
             ' lists accepted the drop, since lbDragOver offers nothing else.
             Dim dropEffect As DragDropEffects = DoDragDrop(itemSelected, DragDropEffects.All)
-            ' The item is removed from the source only after the target has added it. Dropping
-            ' onto the same list appends a copy at the end, and the original index is unchanged,
-            ' so the item moves to the bottom. Dropping elsewhere leaves it in place.
+            ' The item is removed from the source only after the other list has added it; a drop
+            ' on the same list is refused (lbDragOver), so the item stays in place.
             If dropEffect = DragDropEffects.All Then
                 lbNormal.Items.RemoveAt(lbNormal.IndexFromPoint(e.X, e.Y))
             End If
@@ -227,9 +226,9 @@ Public Class UC_CustomRibbon
     End Sub
 
     Private Sub lbDragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lbSmall.DragOver, lbNormal.DragOver
-        ' Every drag is accepted, whatever its data. lbDragDrop checks for a string before using
-        ' it.
-        e.Effect = DragDropEffects.All
+        ' A drag is accepted by the other list only, so a click that drops an item on its own list
+        ' leaves it in place. lbDragDrop checks for a string before using it.
+        e.Effect = If(sender.Items.Contains(e.Data.GetData(DataFormats.StringFormat)), DragDropEffects.None, DragDropEffects.All)
     End Sub
 
     ''' <summary>

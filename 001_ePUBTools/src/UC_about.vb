@@ -72,6 +72,10 @@ Public Class UC_about
 
         Catch ex As Exception
 
+        Finally
+            ' Both the download and the empty .tmp file GetTempFileName made go, whatever happened.
+            File.Delete(tf)
+            File.Delete(Path.ChangeExtension(tf, ".tmp"))
         End Try
 
     End Sub
@@ -110,6 +114,10 @@ Public Class UC_about
 
         Catch ex As Exception
 
+        Finally
+            ' Both the download and the empty .tmp file GetTempFileName made go, whatever happened.
+            File.Delete(tf)
+            File.Delete(Path.ChangeExtension(tf, ".tmp"))
         End Try
 
     End Sub

@@ -94,8 +94,10 @@ GetType(frmUS1).Assembly)
             End Select
         Next
 
-        ' Set even when nothing is checked.
+        ' Set even when nothing is checked. The button is then disabled, so a second click before
+        ' the form closes adds nothing again.
         htmlclean.StyleSelect = True
+        btnStyle.Enabled = False
 
     End Sub
 
