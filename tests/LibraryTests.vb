@@ -19,6 +19,13 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub IsPathValid_needs_a_drive_root_and_no_invalid_characters()
+        Assert.True(OperationsIO.IsPathValid("C:\Temp"))
+        Assert.False(OperationsIO.IsPathValid("C:\Temp/1"))
+        Assert.False(OperationsIO.IsPathValid("Temp\Books"))
+    End Sub
+
+    <Fact>
     Public Sub WordTrim_and_EntityToUnicode()
         Assert.Equal("don't", StringManipulation.WordTrim(" - ""don't"", "))
         Assert.Equal("en&#8212;dash &#x2013; &Auml;", StringManipulation.EntityToUnicode("en&mdash;dash &#x2013; &Auml;"))

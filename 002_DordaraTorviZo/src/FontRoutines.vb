@@ -97,6 +97,8 @@ Public Module FontRoutines
         If Reg_Key Is Nothing Then
             'XP uses newer key
             strRegKey = "SOFTWARE\Microsoft\Windows\CurrentVersion\Fonts"
+        Else
+            Reg_Key.Close()
         End If
 
         Return strRegKey

@@ -35,6 +35,7 @@ Public Module ImageExtensions
         Catch
             If newImage IsNot Nothing Then
                 newImage.Dispose()
+                newImage = Nothing
             End If
         End Try
         Return newImage

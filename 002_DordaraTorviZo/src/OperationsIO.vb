@@ -160,6 +160,7 @@ Public Module OperationsIO
 
     ' pathString must be at least three characters long, or Substring throws.
     If Not rootPathCheck.IsMatch(pathString.Substring(0, 3)) Then
+      Return False
     End If
 
     Dim fileNamePortionOfPath As String = New String(Path.GetInvalidPathChars())

@@ -52,6 +52,7 @@ Public Module RegistryRoutines
       ' A missing value yields Nothing, which equals "" here, so it gets this message too, as does
       ' a stored empty string. An error message already set is kept.
       If ErrInfo = "" And ReturnValue = "" Then ErrInfo = "No value found for requested registry key"
+      If TmpKey IsNot Nothing Then TmpKey.Close()
     End Try
     Return ReturnValue
   End Function
