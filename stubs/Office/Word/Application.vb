@@ -53,7 +53,7 @@ Namespace Microsoft.Office.Interop.Word
                 Return ActiveDocument.Win
             End Get
         End Property
-        Default Public ReadOnly Property International(Index As WdInternationalIndex) As Object
+        Public ReadOnly Property International(Index As WdInternationalIndex) As Object
             Get
                 Return Globalization.CultureInfo.CurrentCulture.TextInfo.ListSeparator
             End Get
