@@ -175,7 +175,8 @@ Public Class frmCS1
         Dim rm As New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCS1).Assembly)
         ConfigOpt.Initialize(Helper.cfgFileName)
 
-        Me.Location = New System.Drawing.Point(ConfigOpt.GetInteger("CS1x"), ConfigOpt.GetInteger("CS1y"))
+        Dim scr As Rectangle = Screen.FromControl(Me).WorkingArea
+        Me.Location = New System.Drawing.Point(Math.Max(scr.Left, Math.Min(ConfigOpt.GetInteger("CS1x"), scr.Right - Me.Width)), Math.Max(scr.Top, Math.Min(ConfigOpt.GetInteger("CS1y"), scr.Bottom - Me.Height)))
         btnFindNext.Text = rm.GetString("btnFindNext")
         btnReplace.Text = rm.GetString("btnReplace")
         btnExit.Text = rm.GetString("btnExit")

@@ -59,6 +59,7 @@ Public Class frmInsertChar
     End Sub
 
     Private Sub frmInsertChar_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Location = New Point(ConfigOpt.GetInteger("InsertCharx"), ConfigOpt.GetInteger("InsertChary"))
+        Dim scr As Rectangle = Screen.FromControl(Me).WorkingArea
+        Me.Location = New Point(Math.Max(scr.Left, Math.Min(ConfigOpt.GetInteger("InsertCharx"), scr.Right - Me.Width)), Math.Max(scr.Top, Math.Min(ConfigOpt.GetInteger("InsertChary"), scr.Bottom - Me.Height)))
     End Sub
 End Class

@@ -20,7 +20,8 @@ Public Class frmVM4a
     Private Sub frmVM4a_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim rm As New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmVM4).Assembly)
         ConfigOpt.Initialize(Helper.cfgFileName)
-        Me.Location = New System.Drawing.Point(ConfigOpt.GetInteger("VM4ax"), ConfigOpt.GetInteger("VM4ay"))
+        Dim scr As Rectangle = Screen.FromControl(Me).WorkingArea
+        Me.Location = New System.Drawing.Point(Math.Max(scr.Left, Math.Min(ConfigOpt.GetInteger("VM4ax"), scr.Right - Me.Width)), Math.Max(scr.Top, Math.Min(ConfigOpt.GetInteger("VM4ay"), scr.Bottom - Me.Height)))
 
         Me.LabelIcon.Image = Drawing.SystemIcons.Warning.ToBitmap()
         Me.lblTitle.Text = rm.GetString("Caution")
