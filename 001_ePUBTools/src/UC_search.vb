@@ -48,7 +48,7 @@ Public Class UC_search
         Dim myOpenFileDialog As OpenFileDialog = New OpenFileDialog()
         myOpenFileDialog.Filter = "Supported types|*.docx;*.xml"
         myOpenFileDialog.Title = RM.GetString("SelReplace")
-        myOpenFileDialog.InitialDirectory = "%USERPROFILE%\My Documents\"
+        myOpenFileDialog.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
         myOpenFileDialog.FilterIndex = 2
         myOpenFileDialog.CheckFileExists = True
         ' A cancelled dialog leaves the chosen file as it was.
