@@ -8,14 +8,14 @@ Public Module Encryption
         ' sha256 (compared case-insensitively) it shows a message box and returns False, so
         ' callers must check the type of the result.
         Dim fs As FileStream
-        Dim hash_thing
-        Dim hashnotrestringnee
+        Dim hash_algorithm
+        Dim hash_string
         If hash_type.ToLower = "md5" Then
-            hash_thing = MD5.Create()
+            hash_algorithm = MD5.Create()
         ElseIf hash_type.ToLower = "sha1" Then
-            hash_thing = SHA1.Create()
+            hash_algorithm = SHA1.Create()
         ElseIf hash_type.ToLower = "sha256" Then
-            hash_thing = SHA256.Create()
+            hash_algorithm = SHA256.Create()
         Else
             MsgBox("Unknown type of hash : " & hash_type, MsgBoxStyle.Critical)
             Return False
@@ -26,10 +26,10 @@ Public Module Encryption
         ' ComputeHash reads from the current position to the end, so the position must be zero for
         ' the whole file to be covered.
         fs.Position = 0
-        Dim hash_bullshit As Byte() = hash_thing.ComputeHash(fs)
-        hashnotrestringnee = StringManipulation.PrintByteArray(hash_bullshit)
+        Dim hash_bytes As Byte() = hash_algorithm.ComputeHash(fs)
+        hash_string = StringManipulation.PrintByteArray(hash_bytes)
         fs.Close()
-        Return hashnotrestringnee
+        Return hash_string
     End Function
     Public Function md5_hash(ByVal file_name As String)
         Return hash_generator("md5", file_name)
@@ -79,10 +79,10 @@ Public Module Encryption
                     ' The >> operator on Integer is arithmetic, so this emulates a logical shift
                     ' right by one. Clearing bit 0 makes the division exact, and the mask clears
                     ' the sign bit. For example, -2 becomes 2147483647.
-                    r = ((r And -2) \ 2L) And 2147483647L
+                    r = ((r And -2) \ 2L) And Integer.MaxValue
                     r = r Xor dwPolynomial
                 Else
-                    r = ((r And -2) \ 2L) And 2147483647L
+                    r = ((r And -2) \ 2L) And Integer.MaxValue
                 End If
             Next
             dwCrcTable(i) = r

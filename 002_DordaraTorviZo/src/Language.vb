@@ -52,7 +52,6 @@ Public Module Language
 
         'if C#, add the variable types as this doesn't like my shit
         Dim Langs As New Dictionary(Of String, Integer)
-        Dim name_string As String = Name
 
         ' Keys are matched exactly and case-sensitively, and 999999 is returned for any name not
         ' listed. The dictionary is rebuilt on every call.
@@ -461,11 +460,11 @@ Public Module Language
         Dim LCIDs_SortByEnglish As New SortedDictionary(Of String, Integer)(StringComparer.CurrentCulture)
         Dim List_LCIDs As HashSet(Of Integer) = GetLCID()
         For Each LCID_Listed In List_LCIDs
-            Dim Bleh = EnglishNameLCID(LCID_Listed)
-            If Bleh <> "" Then
+            Dim EnglishName = EnglishNameLCID(LCID_Listed)
+            If EnglishName <> "" Then
                 ' Every listed LCID must have a distinct English name, because a repeated key
                 ' makes Add throw and the whole list is lost.
-                LCIDs_SortByEnglish.Add(Bleh, LCID_Listed)
+                LCIDs_SortByEnglish.Add(EnglishName, LCID_Listed)
             End If
         Next
         Return LCIDs_SortByEnglish
@@ -473,13 +472,12 @@ Public Module Language
 
     Public Function GetLCID_Native() As SortedDictionary(Of String, Integer)
         Dim LCIDs_SortByNative As New SortedDictionary(Of String, Integer)(StringComparer.CurrentCulture)
-        Dim List_LCIDs As New HashSet(Of Integer)
-        List_LCIDs = GetLCID()
+        Dim List_LCIDs As HashSet(Of Integer) = GetLCID()
         For Each LCID_Listed In List_LCIDs
-            Dim Bleh = NativeNameLCID(LCID_Listed)
-            If Bleh <> "" AndAlso Not LCIDs_SortByNative.ContainsKey(Bleh) Then
+            Dim NativeName = NativeNameLCID(LCID_Listed)
+            If NativeName <> "" AndAlso Not LCIDs_SortByNative.ContainsKey(NativeName) Then
                 ' A repeated native name keeps the LCID enumerated first, as in GetLCID_ISO.
-                LCIDs_SortByNative.Add(Bleh, LCID_Listed)
+                LCIDs_SortByNative.Add(NativeName, LCID_Listed)
             End If
         Next
         Return LCIDs_SortByNative
@@ -489,12 +487,12 @@ Public Module Language
         Dim LCIDs_SortByISO As New SortedDictionary(Of String, Integer)(StringComparer.CurrentCulture)
         Dim List_LCIDs As HashSet(Of Integer) = GetLCID()
         For Each LCID_Listed In List_LCIDs
-            Dim Bleh = TwoLetterISOLCID(LCID_Listed)
+            Dim TwoLetterISO = TwoLetterISOLCID(LCID_Listed)
             ' Many LCIDs share an ISO code; for example, 1033 and 2057 both give "en". The first
             ' one enumerated is kept and later ones are skipped, so which LCID a code maps to
             ' depends on the set's enumeration order.
-            If Bleh <> "" AndAlso Not LCIDs_SortByISO.ContainsKey(Bleh) Then
-                LCIDs_SortByISO.Add(Bleh, LCID_Listed)
+            If TwoLetterISO <> "" AndAlso Not LCIDs_SortByISO.ContainsKey(TwoLetterISO) Then
+                LCIDs_SortByISO.Add(TwoLetterISO, LCID_Listed)
             End If
         Next
         Return LCIDs_SortByISO
