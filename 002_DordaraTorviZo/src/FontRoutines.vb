@@ -10,15 +10,12 @@ Public Module FontRoutines
 
         'this list will hold the name of all the fixed-width fonts that
         'are installed on the system
-        'Let's get the font family list
-        'Loop through each font and add it to the list that
         Dim fontList As New List(Of String)
-        Dim monoFams As New List(Of String)
 
-        'are fixed-width
+        'Loop through each font family and add it to the list if it
+        'is fixed-width in the regular style formatting
         For Each ff As FontFamily In FontFamily.Families
 
-            'the regular style formatting
             If ff.IsStyleAvailable(FontStyle.Regular) Then
 
                 ' Families without a Regular style are skipped entirely; 8 point is only a
@@ -26,8 +23,7 @@ Public Module FontRoutines
                 Dim fnt As New Font(ff, 8, FontStyle.Regular, GraphicsUnit.Point)
 
                 'add this font to the list if its fixed-width
-                Dim rslt As Boolean = IsFixedWidth(fnt, g)
-                If rslt Then
+                If IsFixedWidth(fnt, g) Then
                     ' Family names are added in the order FontFamily.Families returns them.
                     fontList.Add(ff.Name)
                 End If
@@ -110,7 +106,7 @@ Public Module FontRoutines
 
         'Should search in "Windows Font" folder for font, typefaceName is basically just the name of font w/o ".ttf"
         Dim fontPath As String = ""
-        Dim Returned_Value As String = "" 'Variable to hold returned registry value
+        Dim ErrInfo As String = "" 'Variable to hold the error message of ReadRegValue
         Dim strRegKey As String 'Variable to hold registry location of installed fonts
         Dim fontFile As String = "" 'Variable to hold the font file name
 
@@ -126,20 +122,20 @@ Public Module FontRoutines
             ' The loop body runs at most once, and Exit Do serves as an early exit. The value name
             ' is tried as given, then with " (TrueType)", then with " (All res)"; the first
             ' non-empty result wins.
-            fontPath = ReadRegValue(RegistryHive.LocalMachine, strRegKey, FontName, Returned_Value)
+            fontPath = ReadRegValue(RegistryHive.LocalMachine, strRegKey, FontName, ErrInfo)
             If fontPath <> "" Then
                 fontFile = fontPath
                 Exit Do
             End If
 
-            fontPath = ReadRegValue(RegistryHive.LocalMachine, strRegKey, FontName & " (TrueType)", Returned_Value)
+            fontPath = ReadRegValue(RegistryHive.LocalMachine, strRegKey, FontName & " (TrueType)", ErrInfo)
             If fontPath <> "" Then
                 fontFile = fontPath
                 Exit Do
             End If
 
             'The following reg value occurs when >1 file exists for font
-            fontPath = ReadRegValue(RegistryHive.LocalMachine, strRegKey, FontName & " (All res)", Returned_Value)
+            fontPath = ReadRegValue(RegistryHive.LocalMachine, strRegKey, FontName & " (All res)", ErrInfo)
             If fontPath <> "" Then
                 fontFile = fontPath
                 Exit Do

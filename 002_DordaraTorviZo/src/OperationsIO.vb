@@ -90,8 +90,7 @@ Public Module OperationsIO
   ''' <param name="FileName">File name and path where the text in</param>
   ''' <remarks>Uses System.IO.File object</remarks>
   Public Function ReadFile2Str(FileName As String)
-    Dim result As String = System.IO.File.ReadAllText(FileName)
-    Return result
+    Return System.IO.File.ReadAllText(FileName)
   End Function
 
 
@@ -107,14 +106,14 @@ Public Module OperationsIO
     ' Starts True, so only an exception turns it False. The process's exit code is not read.
     ShellandWait = True
     Try
-      Dim z As New Diagnostics.Process
-      z.StartInfo.FileName = ProcessPath
-      z.StartInfo.Arguments = Arguments
-      z.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
-      z.Start()
+      Dim proc As New Diagnostics.Process
+      proc.StartInfo.FileName = ProcessPath
+      proc.StartInfo.Arguments = Arguments
+      proc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
+      proc.Start()
       ' Blocks the calling thread, with no timeout, until the process ends.
-      z.WaitForExit()
-      z.Close()
+      proc.WaitForExit()
+      proc.Close()
     Catch
       ShellandWait = False
     End Try
@@ -134,7 +133,7 @@ Public Module OperationsIO
     Try
       ' Opening with the default read sharing fails while another handle has write access, and
       ' that failure marks the file as in use.
-      Using sw As IO.FileStream = New IO.FileStream(sFile, IO.FileMode.Open, IO.FileAccess.Read)
+      Using fs As IO.FileStream = New IO.FileStream(sFile, IO.FileMode.Open, IO.FileAccess.Read)
       End Using
     Catch excIO As IO.IOException
       ' Only this exact type means the file is absent. Any other IOException, a missing directory

@@ -51,9 +51,8 @@ Public Module StringManipulation
       If Not results.ContainsKey(match.Value) Then
         Dim decoded As String = WebUtility.HtmlDecode(match.Value)
         If decoded.Length = 1 Then
-          ' Converting the character to its code and back gives the same character, e.g. "&lt;"
-          ' becomes "<".
-          results.Add(match.Value, ChrW(Convert.ToInt32(decoded(0))))
+          ' E.g. "&lt;" becomes "<".
+          results.Add(match.Value, decoded)
         End If
       End If
     Next
@@ -95,7 +94,7 @@ Public Module StringManipulation
       result += ChrW(j)
     Next
     result += ChrW(173)
-    Return result.ToString()
+    Return result
   End Function
 
 
@@ -106,7 +105,7 @@ Public Module StringManipulation
   ''' <param name="AddLigatures">Optional. Add the ligatures to the string before checking</param>
   ''' <returns>String</returns>
   Public Function unique_char(RawString As String, Optional AddLigatures As Boolean = True) As String
-    Dim uniqueChars() As Char = CType("", Char())
+    Dim uniqueChars() As Char
     Dim result As String
     Dim again As Boolean = True
     Dim changed As Boolean
@@ -174,8 +173,7 @@ Public Module StringManipulation
     Dim r As Regex = New Regex("<.*?>", RegexOptions.Singleline)
     ' Everything from a "<" to the next ">" is removed, across lines too, so "a < b > c" becomes
     ' "a  c". A "<" with no later ">" stays.
-    Dim s As String = r.Replace(html, "")
-    Return s
+    Return r.Replace(html, "")
   End Function
 
 
