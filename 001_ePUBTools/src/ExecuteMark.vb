@@ -8,19 +8,19 @@ Module ExecuteMark
 
     Public Sub CatchMarkButtonEvent(ByVal sender As Object, ByVal e As Ribbon.RibbonControlEventArgs)
         Dim btn As Ribbon.RibbonButton = CType(sender, Ribbon.RibbonButton)
-        Dim descrArg1 As String = String.Empty
+        Dim markFile As String = String.Empty
 
         For Each row As System.Data.DataRow In Helper.MarkTable.Rows
             ' Buttons are matched to mark rows by ScreenTip against column 0. No match leaves
-            ' descrArg1 empty, and then nothing runs.
+            ' markFile empty, and then nothing runs.
             If row(0) = btn.ScreenTip Then
-                descrArg1 = CType(row(0), String)
+                markFile = CType(row(0), String)
                 Exit For
             End If
         Next
-        If descrArg1 = "" Then
+        If markFile = "" Then
         Else
-            markeren.ExecuteMark(descrArg1)
+            markeren.ExecuteMark(markFile)
         End If
     End Sub
 End Module

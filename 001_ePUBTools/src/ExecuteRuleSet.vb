@@ -24,10 +24,10 @@ Module ExecuteRuleSet
             Dim mbr As DialogResult = TDialog.Show(info, RM.GetString("Information"), MessageBoxButtons.YesNo, MessageBoxIcon.Question)
 
             If mbr = DialogResult.Yes Then
-                Dim previousbool As Microsoft.Office.Interop.Word.WdViewType
+                Dim previousView As Microsoft.Office.Interop.Word.WdViewType
                 ' Only the view type is restored after processing. A zoom raised to 100 stays at
                 ' 100.
-                previousbool = Helper.wordapp.ActiveWindow.View.Type
+                previousView = Helper.wordapp.ActiveWindow.View.Type
                 Helper.wordapp.ActiveWindow.View.Type = Microsoft.Office.Interop.Word.WdViewType.wdNormalView
 
                 If Helper.wordapp.ActiveWindow.View.Zoom.Percentage < 100 Then
@@ -42,7 +42,7 @@ Module ExecuteRuleSet
                 ' The view is restored after the user closes this dialog.
                 TDialog.Show(RM.GetString("searchended"), RM.GetString("searchproc"), MessageBoxButtons.OK, MessageBoxIcon.Information)
 
-                Helper.wordapp.ActiveWindow.View.Type = previousbool
+                Helper.wordapp.ActiveWindow.View.Type = previousView
             End If
         End If
     End Sub

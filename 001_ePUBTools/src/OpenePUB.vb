@@ -30,7 +30,7 @@ Partial Module OpenePUB
     Dim SessionDir As String = String.Empty
 
     Sub open_epub()
-        Dim withoutException As System.Windows.Forms.DialogResult
+        Dim closeAnswer As System.Windows.Forms.DialogResult
         Dim EPUBfile As String
         Dim EPUBfilename As String
         Dim withoutExtension As String
@@ -43,11 +43,11 @@ Partial Module OpenePUB
         ' Word throws when no document is open, and the empty catch lets the import continue.
         Try
             Helper.worddoc = Globals.ThisAddIn.Application.ActiveDocument
-            withoutException = TDialog.Show(res_man.GetString("CloseCurrentDoc"), _
+            closeAnswer = TDialog.Show(res_man.GetString("CloseCurrentDoc"), _
                 res_man.GetString("question"), _
                 MessageBoxButtons.YesNo, _
                 MessageBoxIcon.Question)
-            If withoutException = System.Windows.Forms.DialogResult.Yes Then
+            If closeAnswer = System.Windows.Forms.DialogResult.Yes Then
                 Helper.worddoc.Close()
             End If
 
@@ -66,11 +66,11 @@ Partial Module OpenePUB
             ' folder is deleted after saving.
             searchdir = IO.Path.GetTempPath() & withoutExtension
             FileList = New List(Of String)(extract_epub(EPUBfile, searchdir)) 'Extract ePUP file
-            Dim ValueIO As Integer
-            ValueIO = process_opf(FileList)
+            Dim opfResult As Integer
+            opfResult = process_opf(FileList)
             ' process_opf returns 1 when no OPF is found or the version is not 2.0; no document is
             ' created in that case.
-            If ValueIO = 1 Then
+            If opfResult = 1 Then
                 Exit Sub
             End If
 

@@ -64,14 +64,14 @@ Module ProcessVervangDoc
     ''' </summary>
     ''' <param name="ProgressIndicator">Voortgang wel of geen tonen</param>
     Public Sub TabelVolgorde(Optional ByVal ProgressIndicator As Boolean = False)
-        Dim ReadSRRD As Boolean
+        Dim SRDocInUse As Boolean
         ' The extension check is case-sensitive; any other file is only logged and yields no
         ' tables.
         If File.Exists(ConfigOpt.GetString("locVervang")) And Path.GetExtension(ConfigOpt.GetString("locVervang")) = ".docx" Then
             LogAppEvent("Processing SR .docx file.", False)
             ' A document that is in use is skipped, which leaves SRRules without tables.
-            ReadSRRD = OperationsIO.FileInUse(ConfigOpt.GetString("locVervang"))
-            If Not ReadSRRD Then
+            SRDocInUse = OperationsIO.FileInUse(ConfigOpt.GetString("locVervang"))
+            If Not SRDocInUse Then
                 Dim wdoc As Package
                 Dim mainDocPart As PackagePart
                 Dim xmlStream As Stream

@@ -54,14 +54,14 @@ Public Class ThisAddIn
         End With
     End Sub
 
-    Private Sub Application_Document(Doc As Word.Document) Handles Application.DocumentOpen
+    Private Sub Application_DocumentOpen(Doc As Word.Document) Handles Application.DocumentOpen
         ' Uses the active document, not the Doc argument.
         Helper.worddoc = Globals.ThisAddIn.Application.ActiveDocument
         Helper.LogAppEvent("Opening document", True)
         Call ToggleButtons(True)
     End Sub
 
-    Private Sub Application_DocumentChange() Handles Application.DocumentBeforeClose
+    Private Sub Application_DocumentBeforeClose() Handles Application.DocumentBeforeClose
         ' This runs before the close, so a count of 1 means the last document is closing.
         If Helper.wordapp.Documents.Count = 1 Then
             HTMLClean.HTMLrun = False

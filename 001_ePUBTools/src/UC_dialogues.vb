@@ -19,9 +19,9 @@ Public Class UC_dialogues
         ' Add any initialization after the InitializeComponent() call.
         Dim rm As New Resources.ResourceManager("ePUBTools.stringcol", GetType(UC_dialogues).Assembly)
 
-        Dim Rb1 As Boolean = False
-        Dim Rb2 As Boolean = False
-        Dim Rb3 As Boolean = False
+        Dim DoubleFound As Boolean = False
+        Dim SingleFound As Boolean = False
+        Dim AngleFound As Boolean = False
 
         ' The stored style is matched against control names, so renaming a radio button loses its
         ' saved selection. Every control in these groups must be a RadioButton, or the loop cast
@@ -29,37 +29,37 @@ Public Class UC_dialogues
         For Each rb As RadioButton In gbDouble.Controls
             If rb.Name = SettingsDialog.dblQuoteStyle Then
                 rb.Checked = True
-                Rb1 = True
+                DoubleFound = True
             End If
         Next
 
         For Each rb As RadioButton In gbSingle.Controls
             If rb.Name = SettingsDialog.sglQuoteStyle Then
                 rb.Checked = True
-                Rb2 = True
+                SingleFound = True
             End If
         Next
 
         For Each rb As RadioButton In gbAngle.Controls
             If rb.Name = SettingsDialog.gsQuoteStyle Then
                 rb.Checked = True
-                Rb3 = True
+                AngleFound = True
             End If
         Next
 
         ' check if there is a radio button selected
         ' If there isn't, default an entry for each group
-        If Rb1 = False Then
+        If DoubleFound = False Then
             ' With no match, Double and Single fall back to their first style and Angle falls back
             ' to None.
             rbDouble1.Checked = True
             SettingsDialog.dblQuoteStyle = 1
         End If
-        If Rb2 = False Then
+        If SingleFound = False Then
             rbSingle1.Checked = True
             SettingsDialog.sglQuoteStyle = 1
         End If
-        If Rb3 = False Then
+        If AngleFound = False Then
             rbAngle6.Checked = True
             SettingsDialog.gsQuoteStyle = 6
         End If

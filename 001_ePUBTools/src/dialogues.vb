@@ -62,24 +62,23 @@ Module dialogues
             ' A second full pass over every pair runs only when the first pass flagged something.
             ' A hit during the second pass does not start a third.
             If CD2i = 2 And CD2HitFound = False Then Exit Do
-            Dim uboundQuotesArray As Integer = 1
+            Dim pairIndex As Integer = 1
 ' The label sits below the Dim, so the GoTo keeps the pair index. Each new pass of the Do runs the
 ' Dim again and restarts at pair 1.
 RepeatChecks1:
-            Dim ShowStep As Boolean = ConfigOpt.GetBool("CD2ShowStep")
             If ConfigOpt.GetBool("CD2ShowStep") Then TDialog.Show(myRes.GetString("repeat") & ": " & CD2i & " " & myRes.GetString("van") & " 2" & vbCrLf _
-            & myRes.GetString("stap") & " " & uboundQuotesArray & " " & myRes.GetString("van") & " " & UBound(QuotesArray) & vbCrLf _
-            & myRes.GetString("marks") & " " & Chr(QuotesArray(uboundQuotesArray, 1)) & "…" & Chr(QuotesArray(uboundQuotesArray, 2)), _
+            & myRes.GetString("stap") & " " & pairIndex & " " & myRes.GetString("van") & " " & UBound(QuotesArray) & vbCrLf _
+            & myRes.GetString("marks") & " " & Chr(QuotesArray(pairIndex, 1)) & "…" & Chr(QuotesArray(pairIndex, 2)), _
              CD2Head, MessageBoxButtons.OK, MessageBoxIcon.Information)
-            CD2Step = myRes.GetString("marks") & " " & Chr(QuotesArray(uboundQuotesArray, 1)) & "…" & Chr(QuotesArray(uboundQuotesArray, 2))
-            CD2stap1(QuotesArray(uboundQuotesArray, 1), QuotesArray(uboundQuotesArray, 2))
+            CD2Step = myRes.GetString("marks") & " " & Chr(QuotesArray(pairIndex, 1)) & "…" & Chr(QuotesArray(pairIndex, 2))
+            CD2stap1(QuotesArray(pairIndex, 1), QuotesArray(pairIndex, 2))
             ' Exit Do rather than Exit Sub, so a cancel still runs UnTagQuotes and restores the
             ' saved view type.
             If CD2Geannuleerd Then Exit Do
-            CD2stap2(QuotesArray(uboundQuotesArray, 1), QuotesArray(uboundQuotesArray, 2))
+            CD2stap2(QuotesArray(pairIndex, 1), QuotesArray(pairIndex, 2))
             If CD2Geannuleerd Then Exit Do
-            uboundQuotesArray = uboundQuotesArray + 1
-            If uboundQuotesArray <= UBound(QuotesArray) Then GoTo RepeatChecks1
+            pairIndex = pairIndex + 1
+            If pairIndex <= UBound(QuotesArray) Then GoTo RepeatChecks1
             CD2i = CD2i + 1
         Loop While CD2i <= 2
 
@@ -481,10 +480,10 @@ RepeatChecks1:
         Dim SingleQuoteStyle As Integer = Integer.Parse(ConfigOpt.GetString("sglQuoteStyle")(ConfigOpt.GetString("sglQuoteStyle").Length - 1))
         Dim DoubleQuoteStyle As Integer = Integer.Parse(ConfigOpt.GetString("dblQuoteStyle")(ConfigOpt.GetString("dblQuoteStyle").Length - 1))
         Dim GuillemetQuoteStyle As Integer = Integer.Parse(ConfigOpt.GetString("gsQuoteStyle")(ConfigOpt.GetString("gsQuoteStyle").Length - 1))
-        Dim CheckThis As Boolean = ConfigOpt.GetBool("CheckBrackets")
-        Dim CheckThat As Boolean = ConfigOpt.GetBool("CheckBraces")
-        Dim CheckThose As Boolean = ConfigOpt.GetBool("CheckParenthesis")
-        Dim CheckThese As Boolean = ConfigOpt.GetBool("CheckChevrons")
+        Dim bracketsOn As Boolean = ConfigOpt.GetBool("CheckBrackets")
+        Dim bracesOn As Boolean = ConfigOpt.GetBool("CheckBraces")
+        Dim parenthesesOn As Boolean = ConfigOpt.GetBool("CheckParenthesis")
+        Dim chevronsOn As Boolean = ConfigOpt.GetBool("CheckChevrons")
 
         ' This counts the selected pairs. For example, single style 2, double style 6, guillemet
         ' style 1 and CheckBrackets on gives 3 - 1 + 1 = 3.
@@ -492,35 +491,35 @@ RepeatChecks1:
         If SingleQuoteStyle = 6 Then temp = temp - 1
         If DoubleQuoteStyle = 6 Then temp = temp - 1
         If GuillemetQuoteStyle = 6 Then temp = temp - 1
-        If CheckThis Then temp = temp + 1
-        If CheckThat Then temp = temp + 1
-        If CheckThese Then temp = temp + 1
-        If CheckThose Then temp = temp + 1
+        If bracketsOn Then temp = temp + 1
+        If bracesOn Then temp = temp + 1
+        If chevronsOn Then temp = temp + 1
+        If parenthesesOn Then temp = temp + 1
 
         ReDim QuotesArray(temp, 2)
 
         ' Rows are filled from the highest index down. Scanning starts at row 1, so the order is
         ' guillemet, single, double, braces, brackets, parentheses, chevrons, counting only the
         ' enabled ones.
-        If CheckThese Then
+        If chevronsOn Then
             QuotesArray(temp, 1) = Quotes(13, 1)
             QuotesArray(temp, 2) = Quotes(13, 2)
             temp = temp - 1
         End If
 
-        If CheckThose Then
+        If parenthesesOn Then
             QuotesArray(temp, 1) = Quotes(15, 1)
             QuotesArray(temp, 2) = Quotes(15, 2)
             temp = temp - 1
         End If
 
-        If CheckThis Then
+        If bracketsOn Then
             QuotesArray(temp, 1) = Quotes(16, 1)
             QuotesArray(temp, 2) = Quotes(16, 2)
             temp = temp - 1
         End If
 
-        If CheckThat Then
+        If bracesOn Then
             QuotesArray(temp, 1) = Quotes(17, 1)
             QuotesArray(temp, 2) = Quotes(17, 2)
             temp = temp - 1

@@ -7,12 +7,12 @@ Public Class frmCA2
     ''' <summary>
     ''' Key data includes modifier bits, so only unmodified letters match these cases.
     ''' </summary>
-    Protected Overrides Function ProcessCmdKey(ByRef message As System.Windows.Forms.Message, ByVal keys__1 As System.Windows.Forms.Keys) As Boolean
+    Protected Overrides Function ProcessCmdKey(ByRef message As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
         Dim userLang As String
         userLang = langUI.TwoLetterISOLanguageName
         ' Dutch uses J, N, T, E and O, other languages Y, N, A, E and P; N and E are shared.
         If userLang = "nl" Then
-            Select Case keys__1
+            Select Case keyData
                 Case Keys.J
                     Ja_Click()
                 Case Keys.N
@@ -26,7 +26,7 @@ Public Class frmCA2
                 Case Else
             End Select
         Else
-            Select Case keys__1
+            Select Case keyData
                 Case Keys.Y
                     Ja_Click()
                 Case Keys.N

@@ -8,12 +8,12 @@ Public Class frmCD2
     ''' Only a bare letter matches, because a held Shift, Ctrl or Alt is part of the key value and
     ''' makes it differ from every case.
     ''' </summary>
-    Protected Overrides Function ProcessCmdKey(ByRef message As System.Windows.Forms.Message, ByVal keys__1 As System.Windows.Forms.Keys) As Boolean
+    Protected Overrides Function ProcessCmdKey(ByRef message As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
         Select Case langUI.TwoLetterISOLanguageName
             ' The Dutch shortcuts follow the bracketed first letters of the Dutch captions; any
             ' other language uses Y, N, T, E and P instead.
             Case "nl"
-                Select Case keys__1 'Check pressed key and assign to Case
+                Select Case keyData 'Check pressed key and assign to Case
                     Case Keys.J
                         Ja_Click()
                         ' Returning False after handling passes the key on to normal processing as
@@ -33,7 +33,7 @@ Public Class frmCD2
                         Return False
                 End Select
             Case Else
-                Select Case keys__1 'Check pressed key and assign to Case
+                Select Case keyData 'Check pressed key and assign to Case
                     Case Keys.Y
                         Ja_Click()
                         Return False

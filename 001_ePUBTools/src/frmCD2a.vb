@@ -9,11 +9,11 @@ Public Class frmCD2a
     ''' the check. Returning False leaves the key to normal handling as well.
     ''' </summary>
     Protected Overrides Function ProcessCmdKey(ByRef message As System.Windows.Forms.Message, _
-                                            ByVal keys__1 As System.Windows.Forms.Keys) As Boolean
+                                            ByVal keyData As System.Windows.Forms.Keys) As Boolean
 
         Dim lng As String = langUI.TwoLetterISOLanguageName
         If lng = "nl" Then
-            Select Case keys__1
+            Select Case keyData
                 Case (Keys.T)
                     btnBack.PerformClick()
                     Return False
@@ -22,7 +22,7 @@ Public Class frmCD2a
                     Return False
             End Select
         Else
-            Select Case keys__1
+            Select Case keyData
                 Case (Keys.B)
                     btnBack.PerformClick()
                     Return False

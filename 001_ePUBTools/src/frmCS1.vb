@@ -35,13 +35,13 @@ Public Class frmCS1
     ''' combined with Shift or Ctrl does not equal any case. Returning False lets the key still
     ''' reach the control.
     ''' </summary>
-    Protected Overrides Function ProcessCmdKey(ByRef message As Message, keys__1 As Keys) As Boolean
+    Protected Overrides Function ProcessCmdKey(ByRef message As Message, keyData As Keys) As Boolean
         If tbManualCorrection.Focused = True Or tbFilter.Focused = True Then
             Return False
         End If
         Select Case langUI.TwoLetterISOLanguageName ' twee letter code
             Case "nl"
-                Select Case keys__1
+                Select Case keyData
 
                     Case Keys.Apps 'N rechts
                         If Not SelectedWord.IsEmpty Then ' only if something in listview is selected
@@ -61,7 +61,7 @@ Public Class frmCS1
                         btnAddToDic.PerformClick()
                 End Select
             Case Else
-                Select Case keys__1
+                Select Case keyData
 
                     Case Keys.Apps 'N rechts
                         If Not SelectedWord.IsEmpty Then ' only if something in listview is selected
@@ -829,8 +829,8 @@ Public Class frmCS1
             End If
         Next
         cbUserDic.BeginUpdate()
-        For Each dience In CustomDic.Values
-            cbUserDic.Items.Add(dience)
+        For Each dicName In CustomDic.Values
+            cbUserDic.Items.Add(dicName)
         Next
         cbUserDic.EndUpdate()
         If cbUserDic.Items.Contains(ConfigOpt.GetString("UserDic")) Then
@@ -921,19 +921,19 @@ Public Class frmCS1
     ''' </summary>
     Private Sub CheckExclusion()
         Helper.wordapp.Selection.WholeStory()
-        Dim dutchWord As Microsoft.Office.Interop.Word.WdLanguageID = Helper.wordapp.Selection.LanguageID
+        Dim storyLanguage As Microsoft.Office.Interop.Word.WdLanguageID = Helper.wordapp.Selection.LanguageID
         Helper.wordapp.Selection.Collapse()
-        If dutchWord = "9999999" Then
+        If storyLanguage = Microsoft.Office.Interop.Word.WdConstants.wdUndefined Then
             voorbewerken.setLanguage()
             Helper.wordapp.Selection.WholeStory()
             Helper.wordapp.Selection.Collapse()
-            dutchWord = Helper.wordapp.Selection.LanguageID
+            storyLanguage = Helper.wordapp.Selection.LanguageID
         End If
-        Dim x As Integer = CInt(dutchWord)
+        Dim x As Integer = CInt(storyLanguage)
         Dim y As String = x.ToString("x4")
         ' For example LCID 1043 with the code "nl" gives ExcludeDictionaryNL0413.lex in Word's
         ' custom dictionary folder.
-        ExcludeFile = UserDicDirW & "ExcludeDictionary" & Global.Dordara.TorviZo.Language.TwoLetterISOLCID(dutchWord).ToUpper & y & ".lex"
+        ExcludeFile = UserDicDirW & "ExcludeDictionary" & Global.Dordara.TorviZo.Language.TwoLetterISOLCID(storyLanguage).ToUpper & y & ".lex"
         ExcludeWords.Clear()
         If System.IO.File.Exists(ExcludeFile) Then
             Dim Rooster As New StreamReader(ExcludeFile)

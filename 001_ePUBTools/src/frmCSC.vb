@@ -9,14 +9,14 @@ Imports System.Windows.Forms.ControlPaint
 Public Class frmCSC
 
     ' Reporteert bovenstaande toetsaanslagbewerkingen
-    Protected Overrides Function ProcessCmdKey(ByRef message As Message, ByVal keys__1 As Keys) As Boolean
+    Protected Overrides Function ProcessCmdKey(ByRef message As Message, ByVal keyData As Keys) As Boolean
         ' Shortcut letters follow the interface language, so Dutch uses J/N/T/E/O/G and every
         ' other language uses Y/N/A/E/P/I. Helper.langUI must be set before any key arrives.
         Select Case Helper.langUI.TwoLetterISOLanguageName
             Case "nl"
                 ' A letter pressed with Shift, Ctrl or Alt carries modifier bits, so it matches no
                 ' case here and triggers nothing.
-                Select Case keys__1
+                Select Case keyData
                     Case Keys.J
                         Ja_Click()
                         Return False
@@ -37,7 +37,7 @@ Public Class frmCSC
                         Return False
                 End Select
             Case Else
-                Select Case keys__1
+                Select Case keyData
                     Case Keys.Y
                         Ja_Click()
                         Return False
@@ -84,7 +84,7 @@ Public Class frmCSC
     End Sub
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim resStringCollection3 As ResourceManager =
+        Dim resStringCollection As ResourceManager =
                 New ResourceManager("ePUBTools.stringcol", GetType(frmCSC).Assembly)
 
 
@@ -99,12 +99,12 @@ Public Class frmCSC
 
         ' The designer texts are only an English fallback and are replaced here by the localized
         ' ones.
-        btnCSC_break.Text = resStringCollection3.GetString("btnPause")
-        btnCSC_end.Text = resStringCollection3.GetString("btnEnd")
-        btnCSC_file.Text = resStringCollection3.GetString("btnYesAdd")
-        btnCSC_ja.Text = resStringCollection3.GetString("btnYes")
-        btnCSC_nee.Text = resStringCollection3.GetString("btnNo")
-        btnCSC_Ignore.Text = resStringCollection3.GetString("btnIgnore")
+        btnCSC_break.Text = resStringCollection.GetString("btnPause")
+        btnCSC_end.Text = resStringCollection.GetString("btnEnd")
+        btnCSC_file.Text = resStringCollection.GetString("btnYesAdd")
+        btnCSC_ja.Text = resStringCollection.GetString("btnYes")
+        btnCSC_nee.Text = resStringCollection.GetString("btnNo")
+        btnCSC_Ignore.Text = resStringCollection.GetString("btnIgnore")
 
     End Sub
 
@@ -157,14 +157,14 @@ Public Class frmCSC
     End Sub
 
     Private Sub Break_Click()
-        Dim resStringCollection3 As ResourceManager =
+        Dim resStringCollection As ResourceManager =
             New ResourceManager("ePUBTools.stringcol", GetType(frmCSC).Assembly)
 
         ' Pause sets CSCDoorstarten to False and hides the form instead of closing it, with no
         ' result flag set.
         add_tools.CSCDoorstarten = False
         forms.hideCSC()
-        forms.callCSCa(resStringCollection3.GetString("CheckSC"))
+        forms.callCSCa(resStringCollection.GetString("CheckSC"))
     End Sub
 
     Public Sub Ignore_Click()

@@ -12,11 +12,11 @@ Public Class frmCSS
     ''' is returned in every case, so the key is never marked handled and still goes on to normal
     ''' processing.
     ''' </summary>
-    Protected Overrides Function ProcessCmdKey(ByRef message As Windows.Forms.Message, ByVal keys__1 As System.Windows.Forms.Keys) As Boolean
+    Protected Overrides Function ProcessCmdKey(ByRef message As Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
         ' Dutch uses J and O where other languages use Y and P; N, S and E are the same in both.
         Select Case Helper.langUI.TwoLetterISOLanguageName
             Case "nl"
-                Select Case keys__1
+                Select Case keyData
                     Case Keys.J
                         Call Ja_Click()
                         Return False
@@ -34,7 +34,7 @@ Public Class frmCSS
                         Return False
                 End Select
             Case Else
-                Select Case keys__1
+                Select Case keyData
                     Case Keys.Y
                         Call Ja_Click()
                         Return False
@@ -114,7 +114,7 @@ Public Class frmCSS
         closeCSS()
     End Sub
 
-    Private Sub btnCCS_end_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCSS_end.Click
+    Private Sub btnCSS_end_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCSS_end.Click
         Call Eind_click()
     End Sub
 

@@ -8,10 +8,10 @@ Public Class frmLT1
     ''' Keys are compared with no modifiers, so Alt or Shift combinations don't match here.
     ''' Returning False lets every key continue through normal processing.
     ''' </summary>
-    Protected Overrides Function ProcessCmdKey(ByRef message As Message, ByVal keys__1 As Keys) As Boolean
+    Protected Overrides Function ProcessCmdKey(ByRef message As Message, ByVal keyData As Keys) As Boolean
         Select Case Helper.langUI.TwoLetterISOLanguageName
             Case "nl"
-                Select Case keys__1
+                Select Case keyData
                     Case Keys.J
                         Ja_Click()
                         Return False
@@ -26,7 +26,7 @@ Public Class frmLT1
                         Return False
                 End Select
             Case Else
-                Select Case keys__1
+                Select Case keyData
                     Case Keys.Y
                         Ja_Click()
                         Return False

@@ -4,11 +4,11 @@ Public Class frmVM4
     ''' Helper.langUI, so the constructor must set it before any key arrives. Only unmodified key
     ''' presses match, because the key value compared includes modifier flags.
     ''' </summary>
-    Protected Overrides Function ProcessCmdKey(ByRef message As System.Windows.Forms.Message, ByVal keys__1 As System.Windows.Forms.Keys) As Boolean
+    Protected Overrides Function ProcessCmdKey(ByRef message As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
         Select Case Helper.langUI.TwoLetterISOLanguageName
             Case "nl"
                 ' Dutch letters: J yes, N no, D next, O pause, E end, G ignore, V replace all.
-                Select Case keys__1
+                Select Case keyData
                     Case Keys.J
                         Ja_Click()
                         ' Returning False still reports the key as unprocessed after the action
@@ -34,7 +34,7 @@ Public Class frmVM4
                         Return False
                 End Select
             Case Else
-                Select Case keys__1
+                Select Case keyData
                     Case Keys.Y
                         Ja_Click()
                         Return False

@@ -12,7 +12,7 @@ Partial Module htmlclean
 
     Sub af()
 
-        Dim resourcemanager2 As New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmUS1).Assembly)
+        Dim resman As New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmUS1).Assembly)
         ' Hidden text is shown so that Find and range operations reach it, including the
         ' hidden-text removal.
         wordapp.ActiveWindow.View.ShowHiddenText = True
@@ -23,7 +23,7 @@ Partial Module htmlclean
         ' After one successful run the guard blocks a second conversion, unless IgnoreHTMLCheck is
         ' set. The Else clears the flag so a failed run can be retried.
         If HTMLrun And Not ConfigOpt.GetBool("IgnoreHTMLCheck") Then
-            Global.Dordara.TDialog.TDialog.Show(resourcemanager2.GetString("HTMLrun"), resourcemanager2.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Global.Dordara.TDialog.TDialog.Show(resman.GetString("HTMLrun"), resman.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         Else
             HTMLrun = False
@@ -73,7 +73,7 @@ Partial Module htmlclean
 
         LogAppEvent("Check if smallcaps needs to be retained and if a smallcaps style has been configured.", True)
         If ConfigOpt.GetBool("chkScaps") And ConfigOpt.GetString("StyleScaps") = "" Then
-            Global.Dordara.TDialog.TDialog.Show(resourcemanager2.GetString("ScapsStyle"), resourcemanager2.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Global.Dordara.TDialog.TDialog.Show(resman.GetString("ScapsStyle"), resman.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
 
@@ -107,7 +107,7 @@ Partial Module htmlclean
         LogAppEvent("Check if file has been saved under this name before.", True)
         ' Checked after the saves above, so this tests the name Word is now working on.
         If IO.File.Exists(Helper.worddoc.FullName) = False Then
-            Global.Dordara.TDialog.TDialog.Show("File has not been saved yet.", resourcemanager2.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Global.Dordara.TDialog.TDialog.Show("File has not been saved yet.", resman.GetString("ErrorTitle"), MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         Else
             epubname = Left(Helper.worddoc.FullName, InStrRev(Helper.worddoc.FullName, ".") - 1) & ".epub"
@@ -144,7 +144,7 @@ Partial Module htmlclean
 
         ' Start progressbar
         callPB1()
-        updPB1(resourcemanager2.GetString("Wait"), 0)
+        updPB1(resman.GetString("Wait"), 0)
 
         LogAppEvent("Open raw HTML.", True)
         open_html()
@@ -167,7 +167,7 @@ Partial Module htmlclean
         If Not (ConfigOpt.GetBool("AutomaticHTML")) Then
             LogAppEvent("Open HTML in Word read-only.", True)
             open_html_doc()
-            Global.Dordara.TDialog.TDialog.Show(resourcemanager2.GetString("NoEdit"), resourcemanager2.GetString("Information"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Global.Dordara.TDialog.TDialog.Show(resman.GetString("NoEdit"), resman.GetString("Information"), MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
 
         ConfigOpt.Store()
