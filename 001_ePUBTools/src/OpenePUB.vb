@@ -139,7 +139,7 @@ Partial Module OpenePUB
         Helper.LogAppEvent("Extracting ePUB.", True)
         ' A folder left from an earlier import of a book with the same name is wiped, so only this
         ' book's files sit under it.
-        If CBool(IO.Directory.Exists(targetdir)) = False Then
+        If IO.Directory.Exists(targetdir) = False Then
             IO.Directory.CreateDirectory(targetdir)
         Else
             IO.Directory.Delete(targetdir, True)
@@ -585,7 +585,6 @@ Partial Module OpenePUB
         Helper.wordapp.ActiveWindow.View.Type = Microsoft.Office.Interop.Word.WdViewType.wdNormalView
         Helper.wordapp.Options.Pagination = False
         Dim charcount As Integer = 0
-        Dim i As Integer = 0
 
         For Each chapter As String In html_locs
             Dim MyRange As Word.Range

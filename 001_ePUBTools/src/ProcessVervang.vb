@@ -160,7 +160,7 @@ Module ProcessVervangDoc
             ' Floating-point division, e.g. row 3 of 12 gives 25; a table without rows never
             ' reaches this line.
             Dim Perc As Integer = (r1 / R) * 100
-            If ProgressIndicator Then forms.updPB1(XMLrm.GetString("RuleSetProc") & CStr(TableNr), CInt(Perc))
+            If ProgressIndicator Then forms.updPB1(XMLrm.GetString("RuleSetProc") & CStr(TableNr), Perc)
             r1 += 1
         Next
         Return SRRules
@@ -254,19 +254,17 @@ Module ProcessVervangDoc
         ns.AddNamespace("a", "http://schemas.openxmlformats.org/drawingml/2006/main")
         'Tabellen in object
         Dim MyTables As Xml.XmlNodeList = xmldoc.SelectNodes("//w:body/w:tbl", ns)
-        Dim Tables As Integer = MyTables.Count
         'TabNr
         Dim TabNr As Integer = 1
         'Alle Tabellen
         For Each tbl As Xml.XmlNode In MyTables
             If ProgressIndicator Then forms.updPB1(XMLrm.GetString("RuleSetProc") & CStr(TabNr), 0)
-            Dim MyRuleTable As New DataTable
-            MyRuleTable = CreateRuleTable(TabNr)
+            Dim MyRuleTable As DataTable = CreateRuleTable(TabNr)
             Dim MyRows As Xml.XmlNodeList = tbl.SelectNodes(".//w:tr", ns)
             Dim r As Integer = 1
             For Each objRow As XmlElement In MyRows
                 Dim Perc As Integer = (r / MyRows.Count) * 100
-                If ProgressIndicator Then forms.updPB1(XMLrm.GetString("RuleSetProc") & CStr(TabNr), CInt(Perc))
+                If ProgressIndicator Then forms.updPB1(XMLrm.GetString("RuleSetProc") & CStr(TabNr), Perc)
                 r += 1
                 Dim MySR As DataRow = MyRuleTable.NewRow
                 Dim MyCells As XmlNodeList = objRow.SelectNodes(".//w:tc", ns)

@@ -11,7 +11,7 @@ Module SmartQuotes
         Dim RM As New ResourceManager("ePUBTools.stringcol", GetType(frmCE1).Assembly)
 
         Dim autoformat As Boolean
-        Dim array(,) As String = New String(10, 1) {}
+        Dim array(,) As String
         ' The user's quote AutoFormat option is changed inside the loop and put back afterwards.
         autoformat = Helper.wordapp.Options.AutoFormatAsYouTypeReplaceQuotes
 

@@ -88,7 +88,7 @@ Public Class UC_mark
             End If
 
             ' The full path goes in as a single value; the same path can be added more than once.
-            _markfiles.Rows.Add(odlg.FileName.ToString)
+            _markfiles.Rows.Add(odlg.FileName)
 
         End If
 

@@ -53,7 +53,7 @@ Public Class UC_search
         myOpenFileDialog.CheckFileExists = True
         ' A cancelled dialog leaves the chosen file as it was.
         If myOpenFileDialog.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
-        tbVervangDoc.Text = myOpenFileDialog.FileName.ToString
+        tbVervangDoc.Text = myOpenFileDialog.FileName
         myOpenFileDialog.Dispose()
         ' Reads locVervang, which the TextChanged handler has already set to the chosen file by
         ' this point; moving this above the TextBox assignment would test the previous file

@@ -44,7 +44,7 @@ Public Class UC_spelling
             ' Inverse of the slider mapping in trackFontSize_ValueChanged. For example, size 12.5
             ' gives (12.5 - 8) * 4 = 18. Sizes outside 8 to 16 fail the test above, which leaves
             ' the slider at its designer value and the size box empty.
-            trackFontSize.Value = CInt(CType((sz - 8) * 4, Single))
+            trackFontSize.Value = CInt((sz - 8) * 4)
             tbFontSize.Text = CType(sz, String)
         End If
         cbFontName.SelectedItem = SettingsDialog.MonoFont

@@ -25,8 +25,6 @@ Module Validate_XML
 
     End Function
     Public Function ValidateSRR(FileName As String) As String
-        'Check Resources:
-        Dim resources As String() = Assembly.GetExecutingAssembly().GetManifestResourceNames()
         Dim myAssembly As Assembly = Assembly.GetExecutingAssembly()
         Dim myStream As Stream = myAssembly.GetManifestResourceStream("ePUBTools.SSRSchema.xsd")
         Dim myScheme As XmlSchema = XmlSchema.Read(myStream, Nothing)
@@ -76,8 +74,6 @@ Module Validate_XML
 
     End Function
     Public Function ValidateMark(FileName As String) As String
-        'Check Resources:
-        Dim resources As String() = Assembly.GetExecutingAssembly().GetManifestResourceNames()
         Dim myAssembly As Assembly = Assembly.GetExecutingAssembly()
         Dim myStream As Stream = myAssembly.GetManifestResourceStream("ePUBTools.MarkSchema.xsd")
         Dim myScheme As XmlSchema = XmlSchema.Read(myStream, Nothing)

@@ -120,7 +120,7 @@ Module add_tools
                     ' This extends the range over further capitals, spaces and punctuation until a
                     ' lowercase letter or digit follows. The loop below then trims it back from
                     ' the end, one character at a time.
-                    Dim length As Long = r.MoveEndUntil("abcdefghijklmnopqrstuvwxyz0123456789")
+                    r.MoveEndUntil("abcdefghijklmnopqrstuvwxyz0123456789")
                     While True
                         LastChar = r.Characters.Last.Text
                         ' Capitals are dropped; when none is left (NASAs, whose match ends in a
@@ -346,7 +346,6 @@ uitstap2:
     End Sub
 
     Public Sub check_suscript()
-        Dim suscnum As Integer = 0
         Dim r As Microsoft.Office.Interop.Word.Range
         Dim CurrentWord As String
         Dim rm As System.Resources.ResourceManager = New System.Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCSC).Assembly)
@@ -461,7 +460,6 @@ uitstap2:
                 Catch ex As Exception
                 End Try
             End If
-            Dim result As TDialogResult
             Dim myD As TDialog = New TDialog
 
             Dim xImgAction As Integer = ConfigOpt.GetInteger("xImageAction")
@@ -515,7 +513,6 @@ uitstap2:
             If i.Type = Microsoft.Office.Interop.Word.WdInlineShapeType.wdInlineShapeLinkedPicture Then
                 ' Linked pictures already saved with the document are left alone.
                 If Not i.LinkFormat.SavePictureWithDocument Then
-                    Dim result As TDialogResult
                     Dim myD As TDialog = New TDialog
                     If ConfigOpt.GetBool("LinkImage") = False Then
                         Dim xBreakLink As Integer = ConfigOpt.GetInteger("xBreakLink")

@@ -435,15 +435,14 @@ Module analysis
         Dim align(5) As Double
         Dim pgf As Paragraph
         For Each pgf In worddoc.Paragraphs
-            ' The cases are WdParagraphAlignment values: 0 left, 1 center, 2 right, 3 justify.
-            Select Case CStr(pgf.Alignment)
-                Case "1"
+            Select Case pgf.Alignment
+                Case WdParagraphAlignment.wdAlignParagraphCenter
                     align(1) = align(1) + 1
-                Case "3"
+                Case WdParagraphAlignment.wdAlignParagraphJustify
                     align(2) = align(2) + 1
-                Case "0"
+                Case WdParagraphAlignment.wdAlignParagraphLeft
                     align(3) = align(3) + 1
-                Case "2"
+                Case WdParagraphAlignment.wdAlignParagraphRight
                     align(4) = align(4) + 1
                 Case Else
                     align(5) = align(5) + 1

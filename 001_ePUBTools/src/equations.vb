@@ -128,7 +128,7 @@ Module Equations
         ' CodeBase is a URI, so it goes through Uri.LocalPath to get a file path to the folder
         ' that holds the add-in assembly.
         Dim uri As New Uri(Asm.CodeBase)
-        Dim math2SVG As String = IO.Path.GetDirectoryName(uri.LocalPath.ToString) & "\SVGMath\math2svg"
+        Dim math2SVG As String = IO.Path.GetDirectoryName(uri.LocalPath) & "\SVGMath\math2svg"
         ' Both paths are quoted so that folders with spaces reach the tool as single arguments.
         Dim Options As String = "-s -o """ & svgname & """ """ & mmlname & """"
         Dim result As Boolean = TorviZo.OperationsIO.ShellandWait(math2SVG, Options)

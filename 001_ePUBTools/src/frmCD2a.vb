@@ -63,10 +63,10 @@ Public Class frmCD2a
         Me.lblContent.Text = theManager.GetString("BreakOutText")
         ' A blank line separates the explanatory paragraphs, and single line breaks separate the
         ' dialogue lines.
-        Me.lblExpContent.Text = theManager.GetString("BreakOutExpText1") & ChrW(13) + ChrW(10) & ChrW(13) + ChrW(10) & _
-                                theManager.GetString("BreakOutExpText2") & ChrW(13) + ChrW(10) & ChrW(13) + ChrW(10) & _
-                                theManager.GetString("BreakOutExpDialogue1") & ChrW(13) + ChrW(10) & _
-                                theManager.GetString("BreakOutExpDialogue2") & ChrW(13) + ChrW(10) & _
+        Me.lblExpContent.Text = theManager.GetString("BreakOutExpText1") & vbCrLf & vbCrLf & _
+                                theManager.GetString("BreakOutExpText2") & vbCrLf & vbCrLf & _
+                                theManager.GetString("BreakOutExpDialogue1") & vbCrLf & _
+                                theManager.GetString("BreakOutExpDialogue2") & vbCrLf & _
                                 theManager.GetString("BreakOutExpDialogue3")
         Me.btnBack.Text = theManager.GetString("BackProc")
         Me.btnExit.Text = theManager.GetString("btnEndProc")

@@ -241,7 +241,6 @@ Public Class frmCS1
     Private Sub lstWoord_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstWoord.SelectedIndexChanged
         'show and find selected word
         'Fill suggestionsbox, clear lbsuggestions and add new suggestions.
-        Dim rm As New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCS1).Assembly)
         Dim selWoord As String = ""
         If Not lstWoord.SelectedIndices.Count = 0 Then
             selWoord = lstWoord.SelectedItems(0).Text
@@ -538,7 +537,7 @@ Public Class frmCS1
 
         ' The percentage is an Integer, so 1 of 3 gives 33. The progress bar is updated only when
         ' that whole number changes, so about 100 updates at most.
-        Dim max As Integer = AllWords.Count, cur As Integer = 1
+        Dim cur As Integer = 1
         Dim curPer, lastPer As Integer : lastPer = 0
         If ConfigOpt.GetBool("SpellingEngine") = False And HunspellLangFileExist = True And HunspellAffixFileExist = True Then 'generate wordcount from the shared list
             For Each W In AllWords.Keys
@@ -761,7 +760,7 @@ Public Class frmCS1
         End If
         ' Exports the whole shown set, ignoring the filter. Each line is "word;count" with no
         ' header.
-        csv = String.Join(Environment.NewLine, (From d As KeyValuePair(Of String, Integer) In sd Select Convert.ToString(d.Key) & ";" & Convert.ToString(d.Value)))
+        csv = String.Join(Environment.NewLine, (From d As KeyValuePair(Of String, Integer) In sd Select d.Key & ";" & Convert.ToString(d.Value)))
         Dim win As New SaveFileDialog()
         win.Title = rm.GetString("SaveWordlist")
         win.Filter = "CSV|*.csv|TXT|*.txt"
@@ -801,7 +800,7 @@ Public Class frmCS1
                 newList.Add(temp)
                 ' Each user word is also made known to Hunspell, which is why the Hunspell path in
                 ' load_dictionary2 needs no UserDic check.
-                If Not hunspell Is Nothing Then Dim success As Boolean = hunspell.Add(temp)
+                If Not hunspell Is Nothing Then hunspell.Add(temp)
             Loop
             reader.Close()
             CurrentDic = file
@@ -953,7 +952,7 @@ Public Class frmCS1
     ''' </summary>
     Private Sub btnAddToDic_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddToDic.Click
         If lstWoord.SelectedItems.Count = 0 Then Exit Sub
-        If Not hunspell Is Nothing Then Dim success = hunspell.Add(lstWoord.SelectedItems(0).Text)
+        If Not hunspell Is Nothing Then hunspell.Add(lstWoord.SelectedItems(0).Text)
         UserDic.Add(lstWoord.SelectedItems(0).Text)
         UserDic = UserDic.Distinct.ToList()
         Dim selectedIndex As Integer = lstWoord.SelectedIndices(0)

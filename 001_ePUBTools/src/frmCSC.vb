@@ -89,7 +89,7 @@ Public Class frmCSC
 
 
         ' Get location of the screen preventing the main form to be rendered out of sight
-        Dim screenArea = System.Windows.Forms.Screen.FromControl(CType(Me, Control)).WorkingArea
+        Dim screenArea = System.Windows.Forms.Screen.FromControl(Me).WorkingArea
 
         ' Retrieve position from config to restore position window
         ConfigOpt.Initialize(Helper.cfgFileName)

@@ -37,7 +37,7 @@ Public Class frmEL1
         Dim Tijdelijke_variable As String
         lbWordlist.Items.Clear()
         If Not System.IO.File.Exists(EditFile) Then
-            MsgBox("File does not exist. Will create new file." & Chr(13) & EditFile)
+            MsgBox("File does not exist. Will create new file." & vbCr & EditFile)
         Else
             Dim file As New System.IO.StreamReader(EditFile)
             Tijdelijke_variable = file.ReadLine()

@@ -178,8 +178,6 @@ Public Class frmVE1
         End If
     End Sub
     Private Sub RuleSetLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRuleSetLoad.Click
-        Dim rulesetname As String = lbRulesets.SelectedItem
-        Dim RM As New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmVE1).Assembly)
         EditTable = lbRulesets.SelectedItem
         For i = 0 To Sumtable.GetUpperBound(0)
             ' Rule sets are matched by name, so with duplicate names the last match is the one
@@ -209,7 +207,6 @@ Public Class frmVE1
 
 
     Private Sub btnRuleSetUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRuleSetUp.Click
-        Dim RM As New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmVE1).Assembly)
         ' The list item, the Sumtable entry and the Tables(0) row all move up one place together.
         If lbRulesets.SelectedIndex > 0 Then
             Dim index As Integer = lbRulesets.SelectedIndex - 1
@@ -221,7 +218,6 @@ Public Class frmVE1
         End If
     End Sub
     Private Sub RuleSetDown_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRuleSetDown.Click
-        Dim RM As New Resources.ResourceManager("ePUBTools.stringcol", GetType(frmVE1).Assembly)
         If lbRulesets.SelectedIndex < lbRulesets.Items.Count - 1 Then
             Dim index As Integer = lbRulesets.SelectedIndex + 2
             lbRulesets.Items.Insert(index, lbRulesets.SelectedItem)
@@ -234,7 +230,6 @@ Public Class frmVE1
     Public Sub add_table(ByVal Sumtable As String(,))
         Dim wordtable As Word.Table = VM4BronDoc.Tables _
                 .Item(1)
-        Dim rowcount As Integer = wordtable.Rows.Count
         'verwijder bestaande rijen
         For i = wordtable.Rows.Count To 2 Step -1
             wordtable.Rows(i).Delete()
@@ -265,7 +260,6 @@ Public Class frmVE1
     Public Sub save_table()
         Dim wordtable As Word.Table = VM4BronDoc.Tables _
                 .Item(1)
-        Dim rowcount As Integer = wordtable.Rows.Count
         'verwijder bestaande rijen
         For i = wordtable.Rows.Count To 2 Step -1
             wordtable.Rows(i).Delete()
@@ -346,7 +340,6 @@ Public Class frmVE1
     Public Sub save_grid()
         Dim wordtable As Word.Table = VM4BronDoc.Tables _
             .Item(Sumtable(lbRulesets.SelectedIndex, 0))
-        Dim rowcount As Integer = wordtable.Rows.Count
         'verwijder bestaande rijen
         For i = wordtable.Rows.Count To 2 Step -1
             wordtable.Rows(i).Delete()
@@ -585,7 +578,6 @@ Public Class frmVE1
 
     Private Sub dgvRules_RowValidating(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellCancelEventArgs) Handles dgvRules.RowValidating
         Dim RowIndex As Integer = e.RowIndex
-        Dim RowCount As Integer = dgvRules.Rows.Count
         ' The first row is never normalized.
         If RowIndex = 0 Then Exit Sub
         Dim Wildcards As Boolean = dgvRules.Rows(RowIndex).Cells(0).FormattedValue

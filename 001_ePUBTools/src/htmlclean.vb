@@ -269,15 +269,13 @@ Partial Module htmlclean
             sw.WriteLine("</html>")
         Finally
             If sw IsNot Nothing Then
-                CType(sw, IDisposable).Dispose()
+                sw.Dispose()
             End If
         End Try
 
     End Sub
 
     Public Sub replace_notes()
-        Dim fnote As String = ""
-
         If worddoc.Endnotes.Count <= 0 And worddoc.Footnotes.Count <= 0 Then
             ' do nothing
         Else

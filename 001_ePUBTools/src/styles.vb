@@ -25,10 +25,6 @@ Module styles
     ''' with no style name explicit formatting in the form of each an unique class in its style attribute. To make this as lightweight as possible, we only do this\n
     ''' for the difference with the normal style. Done properly, this can save a lot of file size</remarks>
     Public Sub create_stylesheet()
-        ' Number format with "." as the decimal separator.
-        Dim provider As NumberFormatInfo = New CultureInfo("en-US", False).NumberFormat
-        provider.NumberDecimalSeparator = "."
-
         ' The normal style must be gathered before the named styles, because the named styles are
         ' written only as their difference from normal.
         gather_normal()
@@ -142,13 +138,13 @@ Module styles
         Dim result = ""
         ' Values other than 0 to 3 return an empty string.
         Select Case value
-            Case 0 ' Left
+            Case Word.WdParagraphAlignment.wdAlignParagraphLeft
                 result = "left"
-            Case 1 ' centered
+            Case Word.WdParagraphAlignment.wdAlignParagraphCenter
                 result = "center"
-            Case 2 'right
+            Case Word.WdParagraphAlignment.wdAlignParagraphRight
                 result = "right"
-            Case 3 'justified
+            Case Word.WdParagraphAlignment.wdAlignParagraphJustify
                 result = "justify"
         End Select
         get_alignment = result

@@ -437,8 +437,8 @@ Module vervang
             If ProcHerstarten Then
                 StartTabelVolgNr = VM4StartRijVolgNr
                 ProcHerstarten = False
-                ' 6 is vbYes, so the resumed table is processed without asking.
-                VM4Response = 6
+                ' The resumed table is processed without asking.
+                VM4Response = vbYes
             Else
                 StartTabelVolgNr = 1
 

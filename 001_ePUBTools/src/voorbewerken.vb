@@ -383,9 +383,7 @@ Module voorbewerken
 
     Public Sub RemoveShapes()
 
-        Dim flgRemove As Boolean = False
         Dim s As Microsoft.Office.Interop.Word.Shape
-        Dim resman As New System.Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCE1).Assembly)
 
         ' A converted shape leaves Shapes, so they are taken from the end.
         For i As Integer = worddoc.Shapes.Count To 1 Step -1
@@ -439,7 +437,6 @@ Module voorbewerken
         Dim lt As Microsoft.Office.Interop.Word.List
         Dim li, lio As Long
         Dim lpString As String
-        Dim resman As New System.Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCE1).Assembly)
         Dim lprng As Microsoft.Office.Interop.Word.Range
 
         Dim oldViewType As Microsoft.Office.Interop.Word.WdViewType = Globals.ThisAddIn.Application.ActiveWindow.View.Type
@@ -1134,7 +1131,6 @@ Module voorbewerken
         Dim mySelection As Microsoft.Office.Interop.Word.Range
         Dim breaktxt As String
         Dim BeforeAfter As Boolean
-        Dim resman As New System.Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCE1).Assembly)
 
         ConfigOpt.Initialize(cfgFileName)
         mySelection = wordapp.Selection.Range
@@ -1161,7 +1157,6 @@ Module voorbewerken
         Dim i As Long
         Dim mySelection As Microsoft.Office.Interop.Word.Range
         Dim breaktxt As String
-        Dim resman As New System.Resources.ResourceManager("ePUBTools.stringcol", GetType(frmCE1).Assembly)
 
         ConfigOpt.Initialize(cfgFileName)
         mySelection = wordapp.Selection.Range
